@@ -3,7 +3,7 @@ Imports CertificateMgmt
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.IO
-Imports CertMgmtAgentW.clsCertificateClasses
+Imports clsCertificateClasses
 Imports Microsoft.Win32
 Imports System.ServiceProcess
 Imports System.Timers
@@ -97,7 +97,7 @@ Public Class clsCertQueryAgent
 
         Try
 
-            If fcnReadPropertiesFile(My.Application.Info.DirectoryPath & "\CertMgmt.properties", logger) Then
+            If clsCertInfo.fcnReadPropertiesFile(My.Application.Info.DirectoryPath & "\CertMgmt.properties", logger) Then
                 ' CollectorName.dat takes precedence over AgentName.dat.
                 If FileIO.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\CollectorName.dat") Then
                     clsCertInfo.strAgentName = clsCertInfo.fcnReadAgentName(My.Application.Info.DirectoryPath & "\CollectorName.dat", logger)
@@ -650,10 +650,9 @@ Public Class clsCertQueryAgent
                 structHost.structAlias = strServerName
 
 
-                cert = New X509Certificate2
-                ' The server certificate is exported and imported again to get an
+                ' The server certificate is exported and loaded again to get an
                 ' X509Certificate2 from the handshake certificate.
-                cert.Import(requestWeb.ServicePoint.Certificate.Export(X509ContentType.Cert))
+                cert = New X509Certificate2(requestWeb.ServicePoint.Certificate.Export(X509ContentType.Cert))
 
                 clsCertInfo.subUpdateHostInformation(connDBMisc, structHost, logger)
                 strCommonName = clsCertInfo.fcnGetHostID(connDBMisc, strServerName, logger)
