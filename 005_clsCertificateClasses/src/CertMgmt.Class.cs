@@ -1110,7 +1110,7 @@ namespace clsCertificateClasses
 					string strPwd = fcnDecrypt(dataTable.Rows[0]["fenteno_notify_AuthPassword"].ToString(), ref logger);
 					objClient.Credentials = new System.Net.NetworkCredential(dataTable.Rows[0]["fenteno_notify_AuthUser"].ToString(), strPwd);
 				}
-				objClient.Timeout = Conversions.ToInteger(dataTable.Rows[0]["fenteno_notify_Timeout"]);
+				objClient.Timeout = Conversions.ToInteger(dataTable.Rows[0]["fenteno_notify_Timeout"]) * 1000; //stored in seconds
 
 				try
 				{
