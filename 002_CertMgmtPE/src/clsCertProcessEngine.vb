@@ -387,13 +387,14 @@ Public Class clsCertProcessEngine
 
                                     Select Case modCertMgmtPE.clsCertInfo.strDBType.ToUpper
                                         Case "MYSQL"
-                                            sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString.Replace("\", "\\")
+                                            sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                         Case Else
                                             sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                     End Select
                                     ' Single quotes are doubled so the path can stand inside the
-                                    ' quoted literal of the DataTable filter expressions. The SQL
-                                    ' lookups take the raw path as a parameter instead.
+                                    ' quoted literal of the DataTable filter expressions, which take
+                                    ' backslashes as they are. The SQL lookups take the raw path as
+                                    ' a parameter instead.
                                     sPathParam = sPath.ToString.Replace("'", "''")
 
                                     logger.Debug("Checking if certificate exists in Add table")

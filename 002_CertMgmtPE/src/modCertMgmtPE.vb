@@ -1,4 +1,4 @@
-Module modCertMgmtPE
+Public Module modCertMgmtPE
     Public clsCertInfo As New clsCertificateClasses.clsSecurity
 
     ''' <summary>
