@@ -448,6 +448,26 @@ Public Class frmProperties
 
 
     ''' <summary>
+    ''' Fills the combo with the installed ODBC drivers, each by the name that goes inside
+    ''' Driver={…}. The driver manager is unixODBC, whose drivers are the sections of its
+    ''' odbcinst.ini (in ODBCSYSINI when set, else /etc); the [ODBC] section holds the manager's own
+    ''' options. Errors are only logged, because this runs while the form loads.
+    ''' </summary>
+    Public Sub subReadInstalledODBCDrivers(ByVal cmbDrivers As ComboBox)
+        Dim strSection As String
+        Try
+            For Each strLine As String In File.ReadAllLines(If(Environment.GetEnvironmentVariable("ODBCSYSINI"), "/etc") & "/odbcinst.ini")
+                strSection = strLine.Trim
+                If strSection.StartsWith("[") And strSection.EndsWith("]") And UCase(strSection) <> "[ODBC]" Then
+                    cmbDrivers.Items.Add(strSection.Substring(1, strSection.Length - 2))
+                End If
+            Next
+        Catch ex As Exception
+            logger4prop.Error("Error reading the installed ODBC drivers: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Default database names are set before any file is read, so a value from a file replaces
     ''' them.
     ''' </summary>
