@@ -499,6 +499,8 @@ Public Class frmProperties
                         If File.Exists(My.Application.Info.DirectoryPath & "\CertMgmtJ.properties") Then
                             subJDBCReadPropertiesFile(My.Application.Info.DirectoryPath & "\CertMgmtJ.properties")
                         End If
+                        ' Mono leaves the remaining page hidden when the selected page is removed.
+                        TabControl1.SelectedTab = TabPage2
                         TabControl1.TabPages.Remove(TabPage1)
                     Case "/WINDOWS"
                         If File.Exists(My.Application.Info.DirectoryPath & "\CertMgmt.properties") Then
