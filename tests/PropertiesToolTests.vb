@@ -120,9 +120,10 @@ Public Class PropertiesToolTests
         form.txtJDBCUserID.Text = "certmgmt"
         form.txtJDBCPassword.Text = "certmgmt"
         form.txtJDBCRetypePassword.Text = "certmgmt"
-        form.txtCollectorName.Text = "North_Java"
+        File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>North_Java</CollectorName></CollectorInfo></SolroVik>")
+        form.subJDBCReadCollectorFile()
+        Assert.Equal("North_Java", form.txtCollectorName.Text)
         Assert.Equal("jdbc:mysql://localhost:3306/" & TestDb.Database, form.txtJDBCConnection.Text)
-        File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>Old</CollectorName></CollectorInfo></SolroVik>")
         Assert.Equal({"Properties file saved!"}, Messages(AddressOf form.btnJDBCSavePropertiesfile.PerformClick))
         Assert.False(File.Exists(Path.Combine(TestDb.Folder, "CollectorName.dat")))
 
