@@ -20,6 +20,38 @@ Partial Public Class frmJCServiceManager
         Me.Cursor = Cursors.Default
     End Sub
 
+    Public Sub subInstallService()
+        Dim savedState As New System.Collections.Hashtable()
+        Try
+            lblStatus.Text = "Installing Service..."
+            System.IO.Directory.SetCurrentDirectory(txtServiceLocation.Text)
+            Dim astParams(0) As String
+            astParams(0) = "/LogFile=" & txtServiceLocation.Text & "\JCServiceWrapper.InstallLog"
+            Dim Installer As New System.Configuration.Install.AssemblyInstaller(txtServiceLocation.Text & "\JCServiceWrapper.exe", astParams)
+            Installer.UseNewContext = True
+            Installer.Install(savedState)
+            Installer.Commit(savedState)
+            lblStatus.Text = "Service Installed!"
+        Catch ex As Exception
+            MsgBox(ex.Message, 0, "Error during service install")
+        End Try
+    End Sub
+
+    Public Sub subUninstallService()
+        Dim savedState As New System.Collections.Hashtable()
+        Try
+            lblStatus.Text = "Uninstalling Service..."
+            System.IO.Directory.SetCurrentDirectory(txtServiceLocation.Text)
+            Dim astParams(0) As String
+            astParams(0) = "/LogFile=" & txtServiceLocation.Text & "\JCServiceWrapper.UnInstallLog"
+            Dim Installer As New System.Configuration.Install.AssemblyInstaller(txtServiceLocation.Text & "\JCServiceWrapper.exe", astParams)
+            Installer.Uninstall(savedState)
+            lblStatus.Text = "Service Uninstalled!"
+        Catch ex As Exception
+            MsgBox(ex.Message, 0, "Error during service uninstall")
+        End Try
+    End Sub
+
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         ' Browsing starts in this program's own folder, where the service files are expected.
         FolderBrowserDialog1.SelectedPath = My.Application.Info.DirectoryPath

@@ -1,0 +1,100 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' The service managers (007 Windows collector, 004 Java collector) through their own subs. Mono has
+''' no service control manager: the status check's GetServices throws, and AssemblyInstaller only
+''' loads the named exe (a missing or empty file fails, a real assembly passes).
+''' </summary>
+Public Class ServiceManagerTests
+    Implements IDisposable
+    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "svcmgr-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(root, True)
+    End Sub
+
+    ''' <summary>A fresh folder; each named file is a copy of a real assembly (a stand-in for the service exe).</summary>
+    Private Function NewFolder(ParamArray exes() As String) As String
+        Dim dir As String = Path.Combine(root, Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        For Each exe In exes
+            File.Copy(GetType(log4net.LogManager).Assembly.Location, Path.Combine(dir, exe))
+        Next
+        Return dir
+    End Function
+
+    Private Shared Function Ctl(form As Form, name As String) As Control
+        Return form.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Function Status(form As Form) As String
+        Return DirectCast(Ctl(form, "StatusStrip1"), StatusStrip).Items("lblStatus").Text
+    End Function
+
+    ''' <summary>Runs action, closing each message box it shows; returns their captions.</summary>
+    Private Shared Function Shown(action As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Dim cwd As String = Directory.GetCurrentDirectory()
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
+                                           captions.Add(box.Text)
+                                           box.Close()
+                                       Next
+                                   End Sub
+            timer.Start()
+            Try
+                action()
+            Finally
+                Directory.SetCurrentDirectory(cwd)
+            End Try
+        End Using
+        Return captions
+    End Function
+
+    <Fact>
+    Public Sub CollectorNameIsWrittenOnInstallAndReadByTheLibrary()
+        Dim dir As String = NewFolder("CertMgmtCollectorW.exe")
+        Dim file As String = Path.Combine(dir, "CollectorName.dat")
+        Using form As New WCServiceManager.frmWCServiceManager
+            Ctl(form, "txtServiceLocation").Text = dir
+            ' each change of the name runs the status check, which reports its error
+            Assert.Equal({"Determine Collector install status"}, Shown(Sub() Ctl(form, "txtAgentName").Text = " North "))
+            Assert.Empty(Shown(AddressOf form.subInstallService))
+            Assert.Equal("Service Installed!", Status(form))
+            Assert.Equal("North", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
+
+            ' no name: the element is left out and the collector keeps its default name
+            Shown(Sub() Ctl(form, "txtAgentName").Text = "")
+            form.subWriteAgentNameFile()
+            Assert.Equal("WCollector1", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub JavaCollectorInstallLoadsTheWrapperFromTheChosenFolder()
+        Using form As New JCServiceManager.frmJCServiceManager
+            Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.exe")
+            Assert.Empty(Shown(AddressOf form.subInstallService))
+            Assert.Equal("Service Installed!", Status(form))
+
+            Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.dll")
+            Assert.Equal({"Error during service install"}, Shown(AddressOf form.subInstallService))
+            Assert.Equal("Installing Service...", Status(form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub JavaCollectorUninstallLoadsTheWrapperFromTheChosenFolder()
+        Using form As New JCServiceManager.frmJCServiceManager
+            Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.exe")
+            Assert.Empty(Shown(AddressOf form.subUninstallService))
+            Assert.Equal("Service Uninstalled!", Status(form))
+
+            Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.dll")
+            Assert.Equal({"Error during service uninstall"}, Shown(AddressOf form.subUninstallService))
+            Assert.Equal("Uninstalling Service...", Status(form))
+        End Using
+    End Sub
+End Class
