@@ -49,7 +49,7 @@ Public Class frmAgents
                     ' agent.
                     Dim dtCollectors As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select smnswr_scan_AgentID, Count(smnswr_scan_AgentID) as collector_count from smnswr_scanlist group by smnswr_scan_AgentID", logger)
 
-                    Dim dtAgents As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select smnswr_agent_GUID,smnswr_agent_Name,smnswr_agent_Server,smnswr_agent_Server_Agent,smnswr_agent_Type from smnswr_agent", logger)
+                    Dim dtAgents As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_agent_GUID,fenteno_agent_Name,fenteno_agent_Server,fenteno_agent_Server_Agent,fenteno_agent_Type from fenteno_agent", logger)
                     If dtAgents.Rows.Count > 0 Then
                         For Each row As DataRow In dtAgents.Rows
                             lCount = 0
@@ -57,17 +57,17 @@ Public Class frmAgents
                                 ' Each agent is matched against the grouped scan counts. An agent
                                 ' with no scan rows keeps lCount at 0. For example, scan rows A,
                                 ' A, B give A=2 and B=1, and agent C shows 0.
-                                If row.Item("smnswr_agent_GUID") = rowScan.Item("smnswr_scan_AgentID") Then
+                                If row.Item("fenteno_agent_GUID") = rowScan.Item("smnswr_scan_AgentID") Then
                                     lCount = rowScan.Item("collector_count")
                                     Exit For
                                 End If
                             Next
-                            grdCollectors.Rows.Add(row.Item("smnswr_agent_GUID"), _
-                                                   row.Item("smnswr_agent_Server_Agent"), _
+                            grdCollectors.Rows.Add(row.Item("fenteno_agent_GUID"), _
+                                                   row.Item("fenteno_agent_Server_Agent"), _
                                                    lCount, _
-                                                   row.Item("smnswr_agent_Server"), _
-                                                   row.Item("smnswr_agent_Name"), _
-                                                   row.Item("smnswr_agent_Type"))
+                                                   row.Item("fenteno_agent_Server"), _
+                                                   row.Item("fenteno_agent_Name"), _
+                                                   row.Item("fenteno_agent_Type"))
                         Next
                     End If
                 End If
@@ -129,7 +129,7 @@ Public Class frmAgents
                             connDB = clsCertInfo.fcnOpenDBConnection(logger)
                             If Not IsNothing(connDB) Then
                                 If connDB.State.ToString = "Open" Then
-                                    blnResult = clsCertInfo.fcnDeleteFromDB(connDB, "Delete from smnswr_agent where smnswr_agent_GUID='" & strCollectorID & "'", logger)
+                                    blnResult = clsCertInfo.fcnDeleteFromDB(connDB, "Delete from fenteno_agent where fenteno_agent_GUID='" & strCollectorID & "'", logger)
                                     If blnResult Then
                                         Me.stsLabel.Text = "Deleted"
                                         ' The list is reloaded before the fields are cleared, so

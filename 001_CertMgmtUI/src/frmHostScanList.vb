@@ -165,10 +165,10 @@ Public Class frmHostScanList
 					If cmbAgents.SelectedIndex <> -1 Then
 						' The agent is found by its display name with quotes doubled. If several
 						' agents share a name, the first row is used.
-						dtAgent = clsCertInfo.fcnPullDataFromDB(connDB, "Select smnswr_agent_GUID from smnswr_agent where smnswr_agent_Server_Agent='" & cmbAgents.Text.Replace("'", "''") & "'", logger)
+						dtAgent = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_agent_GUID from fenteno_agent where fenteno_agent_Server_Agent='" & cmbAgents.Text.Replace("'", "''") & "'", logger)
 						If Not IsNothing(dtAgent) Then
 							If dtAgent.Rows.Count > 0 Then
-								drNewRow("smnswr_scan_AgentID") = dtAgent.Rows(0)("smnswr_agent_GUID")
+								drNewRow("smnswr_scan_AgentID") = dtAgent.Rows(0)("fenteno_agent_GUID")
 							End If
 						Else
 							'didn't run?
@@ -448,9 +448,9 @@ Public Class frmHostScanList
 								If Not IsDBNull(dtCertificateInfo.Rows(0)("smnswr_scan_AgentID")) Then
 									' The agent ID is inserted without quotes, so it must be
 									' numeric.
-									Dim dtAgent As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select smnswr_agent_Server_Agent from smnswr_agent where smnswr_agent_GUID=" & dtCertificateInfo.Rows(0)("smnswr_scan_AgentID"), logger)
+									Dim dtAgent As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_agent_Server_Agent from fenteno_agent where fenteno_agent_GUID=" & dtCertificateInfo.Rows(0)("smnswr_scan_AgentID"), logger)
 									If dtAgent.Rows.Count > 0 Then
-										Me.cmbAgents.Text = dtAgent.Rows(0)("smnswr_agent_Server_Agent").ToString
+										Me.cmbAgents.Text = dtAgent.Rows(0)("fenteno_agent_Server_Agent").ToString
 									End If
 								End If
 

@@ -16,11 +16,11 @@ Partial Public Class frmManageCertificates
         Me.Cursor = Cursors.WaitCursor
         stsLabel.Text = "Updating records"
 
-        strsql = "Select smnswr_certs_GUID,smnswr_certs_OwnerID,smnswr_certs_Ignore from smnswr_certificates where "
+        strsql = "Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_Ignore from fenteno_certificates where "
         strWhere = ""
         lngOwnerID = fcnGetOwnerID(cmbOwner.Text)
         For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
-            strWhere += "smnswr_certs_GUID=? or "
+            strWhere += "fenteno_certs_GUID=? or "
             lstGUIDs.Add(If(grdrow.Cells("grdGUID").Value, ""))
         Next
         If strWhere.Length > 0 Then
@@ -41,10 +41,10 @@ Partial Public Class frmManageCertificates
                     If dt.Rows.Count > 0 Then
                         For Each dtrow As DataRow In dt.Rows
                             If bOwnerChanged = True Then
-                                dtrow.Item("smnswr_certs_OwnerID") = lngOwnerID
+                                dtrow.Item("fenteno_certs_OwnerID") = lngOwnerID
                             End If
                             If bIgnoredChanged = True Then
-                                dtrow.Item("smnswr_certs_Ignore") = chkIgnored.Checked
+                                dtrow.Item("fenteno_certs_Ignore") = chkIgnored.Checked
                             End If
                         Next
                         Try
@@ -97,12 +97,12 @@ Partial Public Class frmManageCertificates
 
         stsLabel.Text = "Saving Table"
 
-        strsql = "Select smnswr_certs_GUID,smnswr_certs_OwnerID,smnswr_certs_Ignore from smnswr_certificates where "
+        strsql = "Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_Ignore from fenteno_certificates where "
         strWhere = ""
 
         lngOwnerID = fcnGetOwnerID(cmbOwner.Text)
         For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
-            strWhere += "smnswr_certs_GUID=? or "
+            strWhere += "fenteno_certs_GUID=? or "
             lstGUIDs.Add(If(grdrow.Cells("grdGUID").Value, ""))
         Next
         If strWhere.Length > 0 Then
@@ -121,9 +121,9 @@ Partial Public Class frmManageCertificates
             For Each dtrow As DataRow In dt.Rows
                 Select Case strFieldToUpdate
                     Case "OwnerID"
-                        dtrow.Item("smnswr_certs_OwnerID") = lngOwnerID
+                        dtrow.Item("fenteno_certs_OwnerID") = lngOwnerID
                     Case "Ignore"
-                        dtrow.Item("smnswr_certs_Ignore") = chkIgnored.Checked
+                        dtrow.Item("fenteno_certs_Ignore") = chkIgnored.Checked
                 End Select
             Next
             Try
@@ -219,10 +219,10 @@ Partial Public Class frmManageCertificates
                 strSQLCertsCount = "Select COUNT(1) as CertCount from certificate_view where cview_ignored=1"
 
             Case "Ignored Everywhere"
-                strSQLSelect = "Select smnswr_ignore_GUID,smnswr_ignore_Issuer,smnswr_ignore_IssuedBy,smnswr_ignore_Subject,smnswr_ignore_Algorithm,smnswr_ignore_IssuedTo,smnswr_ignore_SerialNumber,smnswr_ignore_Version,smnswr_ignore_NotBeforeDate,smnswr_ignore_NotAfterDate,smnswr_ignore_Hash "
-                strSQLCertsQuery = " from smnswr_ignorecertificates "
-                strSQLOrderBy = " order by smnswr_ignore_NotAfterDate"
-                strSQLCertsCount = "Select COUNT(1) as CertCount from smnswr_ignorecertificates"
+                strSQLSelect = "Select fenteno_ignore_GUID,fenteno_ignore_Issuer,fenteno_ignore_IssuedBy,fenteno_ignore_Subject,fenteno_ignore_Algorithm,fenteno_ignore_IssuedTo,fenteno_ignore_SerialNumber,fenteno_ignore_Version,fenteno_ignore_NotBeforeDate,fenteno_ignore_NotAfterDate,fenteno_ignore_Hash "
+                strSQLCertsQuery = " from fenteno_ignorecertificates "
+                strSQLOrderBy = " order by fenteno_ignore_NotAfterDate"
+                strSQLCertsCount = "Select COUNT(1) as CertCount from fenteno_ignorecertificates"
 
             Case "Hosts"
                 strSQLSelect = "Select cview_guid,cview_hostname,cview_certpath,cview_alias,cview_issuedBy,cview_owner,cview_issuer,cview_subject,cview_issuedto,cview_algorithm,cview_ignored,cview_startdate,cview_enddate,cview_notifydate,cview_lastscandate,cview_hash "

@@ -28,7 +28,7 @@ Partial Public Class frmManageCertificates
 		For Each grdColumn As DataGridViewColumn In grdAllCertificates.Columns
 			' Rows come back in the order given by strSQLOrderBy, so no column should show a sort
 			' arrow from an earlier grid sort.
-			grdColumn.HeaderCell.SortGlyphDirection = SortOrder.None
+			grdColumn.HeaderCell.SortGlyphDirection = System.Windows.Forms.SortOrder.None
 		Next
 
 		' Lets the cleared grid repaint before the database call. Other queued events also run

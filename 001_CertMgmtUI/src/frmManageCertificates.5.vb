@@ -21,14 +21,14 @@ Partial Public Class frmManageCertificates
                     Not cmbCertView.Text = "Ignored Everywhere" Then
                 'Ignore the certificate
                 Try
-                    connDB = fcnOpenDBConnection(logger)
+                    connDB = clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connDB) Then
                         ' When no connection comes back, or it is not open, the action is skipped
                         ' without a message.
                         If connDB.State.ToString = "Open" Then
                             'Get the certificate id and ignore flag
-                            Dim db As New OdbcDataAdapter("Select smnswr_certs_GUID,smnswr_certs_Ignore from smnswr_certificates where " & _
-                                                              "smnswr_certs_GUID=?", connDB)
+                            Dim db As New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_Ignore from fenteno_certificates where " & _
+                                                              "fenteno_certs_GUID=?", connDB)
                             ' ODBC binds "?" markers by position, not by name, so "@GUID" is only
                             ' a label; parameters must be added in the order their markers appear.
                             db.SelectCommand.Parameters.AddWithValue("@GUID", Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdGUID").Value))
@@ -42,7 +42,7 @@ Partial Public Class frmManageCertificates
                             If dtCerts.Rows.Count > 0 Then
                                 ' GUID identifies a single certificate, so only the first row is
                                 ' changed.
-                                dtCerts.Rows(0)("smnswr_certs_Ignore") = True
+                                dtCerts.Rows(0)("fenteno_certs_Ignore") = True
                                 grdAllCertificates.Rows(e.RowIndex).Cells("grdIgnored").Value = CheckState.Checked
                                 'Refresh the grid
                                 grdAllCertificates.Rows(e.RowIndex).SetValues()
@@ -62,7 +62,7 @@ Partial Public Class frmManageCertificates
                             dbCommand.Dispose()
                             dbCommand = Nothing
                         End If 'If Connection is open
-                        subCloseDBConnection(connDB, logger)
+                        clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
                     logger.Error("Error setting ignored flag.", ex)
@@ -71,7 +71,7 @@ Partial Public Class frmManageCertificates
             Else
                 'Un-Ignore the certificate
                 Try
-                    connDB = fcnOpenDBConnection(logger)
+                    connDB = clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connDB) Then
                         If connDB.State.ToString = "Open" Then
                             ' In this view the Ignored box is always handled here, whatever its
@@ -85,13 +85,13 @@ Partial Public Class frmManageCertificates
                                         ' The value is inserted into the SQL text itself, so
                                         ' single quotes are doubled to keep the value inside the
                                         ' literal; for example O'Neil becomes O''Neil.
-                                        If fcnDeleteFromDB(connDB, _
-                                                   "Delete from smnswr_ignorecertificates where " & _
-                                                       "smnswr_ignore_GUID='" & Replace(Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdGUID").Value), "'", "''") & "'", logger) Then
+                                        If clsCertInfo.fcnDeleteFromDB(connDB, _
+                                                   "Delete from fenteno_ignorecertificates where " & _
+                                                       "fenteno_ignore_GUID='" & Replace(Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdGUID").Value), "'", "''") & "'", logger) Then
                                             'remove it from the grid
                                             'Get the certificate id and ignore flag
-                                            Dim db As New OdbcDataAdapter("Select smnswr_certs_GUID,smnswr_certs_Ignore from smnswr_certificates where " & _
-                                                              "smnswr_certs_Hash=?", connDB)
+                                            Dim db As New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_Ignore from fenteno_certificates where " & _
+                                                              "fenteno_certs_Hash=?", connDB)
                                             ' The ignore entry is removed by GUID but the
                                             ' certificate flags are cleared by hash, so every copy
                                             ' of the same certificate is released.
@@ -103,7 +103,7 @@ Partial Public Class frmManageCertificates
                                             If dtCerts.Rows.Count > 0 Then
                                                 'Change all the certs with that hash value
                                                 For Each dr As DataRow In dtCerts.Rows
-                                                    dr("smnswr_certs_Ignore") = False
+                                                    dr("fenteno_certs_Ignore") = False
                                                 Next
                                                 'Update the database
                                                 Try
@@ -128,15 +128,15 @@ Partial Public Class frmManageCertificates
                                 End Select
                             Else
                                 'Get the certificate id and ignore flag
-                                Dim db As New OdbcDataAdapter("Select smnswr_certs_GUID,smnswr_certs_Ignore from smnswr_certificates where " & _
-                                                                  "smnswr_certs_GUID=?", connDB)
+                                Dim db As New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_Ignore from fenteno_certificates where " & _
+                                                                  "fenteno_certs_GUID=?", connDB)
                                 db.SelectCommand.Parameters.AddWithValue("@GUID", Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdGUID").Value))
                                 Dim dbCommand As OdbcCommandBuilder = New OdbcCommandBuilder(db)
                                 'Populate the data table
                                 Dim dtCerts As New DataTable()
                                 db.Fill(dtCerts)
                                 If dtCerts.Rows.Count > 0 Then
-                                    dtCerts.Rows(0)("smnswr_certs_Ignore") = False
+                                    dtCerts.Rows(0)("fenteno_certs_Ignore") = False
                                     Try
                                         logger.Debug(Me.Name & " - Writing to database")
                                         ' The box is unchecked only after Update returns, so a
@@ -158,7 +158,7 @@ Partial Public Class frmManageCertificates
                                 dbCommand = Nothing
                             End If
                         End If 'If Connection is open
-                        subCloseDBConnection(connDB, logger)
+                        clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
                     logger.Error("Error setting ignore flag.", ex)
@@ -169,12 +169,12 @@ Partial Public Class frmManageCertificates
             If grdAllCertificates.Rows(e.RowIndex).Cells("grdIgnoreEverywhere").Value = CheckState.Unchecked Then
                 'Ignore the certificate everywhere
                 Try
-                    connDB = fcnOpenDBConnection(logger)
+                    connDB = clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connDB) Then
                         If connDB.State.ToString = "Open" Then
                             'Get the certificate id and ignore flag
-                            Dim db As New OdbcDataAdapter("Select smnswr_certs_GUID,smnswr_certs_Ignore,smnswr_certs_Hash from smnswr_certificates where " & _
-                                                              "smnswr_certs_Hash=?", connDB)
+                            Dim db As New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_Ignore,fenteno_certs_Hash from fenteno_certificates where " & _
+                                                              "fenteno_certs_Hash=?", connDB)
                             ' Every certificate row with this hash is marked, so the same
                             ' certificate is ignored on all hosts and locations.
                             db.SelectCommand.Parameters.AddWithValue("@Hash", Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value))
@@ -187,7 +187,7 @@ Partial Public Class frmManageCertificates
                             If dtCerts.Rows.Count > 0 Then
                                 'Change all the certs with that hash value
                                 For Each dr As DataRow In dtCerts.Rows
-                                    dr("smnswr_certs_Ignore") = True
+                                    dr("fenteno_certs_Ignore") = True
                                 Next
                                 'Update the database
                                 Try
@@ -215,8 +215,8 @@ Partial Public Class frmManageCertificates
                             dbCommand = Nothing
 
                             'Add the entry to be ignored.
-                            Dim dbignore As New OdbcDataAdapter("Select smnswr_ignore_GUID,smnswr_ignore_Hash,smnswr_ignore_IssuedBy,smnswr_ignore_IssuedTo,smnswr_ignore_Algorithm,smnswr_ignore_NotBeforeDate,smnswr_ignore_NotAfterDate from smnswr_ignorecertificates where " & _
-                                                                    "smnswr_ignore_Hash=?", connDB)
+                            Dim dbignore As New OdbcDataAdapter("Select fenteno_ignore_GUID,fenteno_ignore_Hash,fenteno_ignore_IssuedBy,fenteno_ignore_IssuedTo,fenteno_ignore_Algorithm,fenteno_ignore_NotBeforeDate,fenteno_ignore_NotAfterDate from fenteno_ignorecertificates where " & _
+                                                                    "fenteno_ignore_Hash=?", connDB)
                             dbignore.SelectCommand.Parameters.AddWithValue("@Hash", Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value))
                             Dim dbCommandignore As OdbcCommandBuilder = New OdbcCommandBuilder(dbignore)
                             'Populate the data table
@@ -228,12 +228,12 @@ Partial Public Class frmManageCertificates
                                 ' Rows.Add() with no values appends a row in the Added state, so
                                 ' Update sends an INSERT rather than an UPDATE.
                                 dtIgnoreCerts.Rows.Add()
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_IssuedBy") = grdAllCertificates.Rows(e.RowIndex).Cells("grdIssuedBy").Value
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_IssuedTo") = grdAllCertificates.Rows(e.RowIndex).Cells("grdIssuedTo").Value
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_Algorithm") = grdAllCertificates.Rows(e.RowIndex).Cells("grdAlgorithm").Value
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_NotBeforeDate") = grdAllCertificates.Rows(e.RowIndex).Cells("grdStartDate").Value
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_NotAfterDate") = grdAllCertificates.Rows(e.RowIndex).Cells("grdEndDate").Value
-                                dtIgnoreCerts.Rows(0)("smnswr_ignore_Hash") = grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value 'ignore hash
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_IssuedBy") = grdAllCertificates.Rows(e.RowIndex).Cells("grdIssuedBy").Value
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_IssuedTo") = grdAllCertificates.Rows(e.RowIndex).Cells("grdIssuedTo").Value
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_Algorithm") = grdAllCertificates.Rows(e.RowIndex).Cells("grdAlgorithm").Value
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_NotBeforeDate") = grdAllCertificates.Rows(e.RowIndex).Cells("grdStartDate").Value
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_NotAfterDate") = grdAllCertificates.Rows(e.RowIndex).Cells("grdEndDate").Value
+                                dtIgnoreCerts.Rows(0)("fenteno_ignore_Hash") = grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value 'ignore hash
                                 Try
                                     ' This write runs even if the flag update above failed; the
                                     ' two writes are separate and not in one transaction.
@@ -250,7 +250,7 @@ Partial Public Class frmManageCertificates
                             dbCommandignore.Dispose()
                             dbCommandignore = Nothing
                         End If 'If Connection is open
-                        subCloseDBConnection(connDB, logger)
+                        clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
                     logger.Error("Error setting the ignore everywhere flag", ex)
@@ -259,7 +259,7 @@ Partial Public Class frmManageCertificates
             Else
                 'Remove ignoring the certificate everywhere
                 Try
-                    connDB = fcnOpenDBConnection(logger)
+                    connDB = clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connDB) Then
                         If connDB.State.ToString = "Open" Then
                             ' Answering No leaves both the database and the grid untouched.
@@ -269,12 +269,12 @@ Partial Public Class frmManageCertificates
                                     ' The delete is by hash, which removes the entry for every
                                     ' copy at once. The certificate flags are cleared only when
                                     ' the delete reports success.
-                                    If fcnDeleteFromDB(connDB, _
-                                               "Delete from smnswr_ignorecertificates where " & _
-                                                   "smnswr_ignore_Hash='" & Replace(Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value), "'", "''") & "'", logger) Then
+                                    If clsCertInfo.fcnDeleteFromDB(connDB, _
+                                               "Delete from fenteno_ignorecertificates where " & _
+                                                   "fenteno_ignore_Hash='" & Replace(Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value), "'", "''") & "'", logger) Then
                                         'Get the certificate id and ignore flag
-                                        Dim db As New OdbcDataAdapter("Select smnswr_certs_GUID,smnswr_certs_Ignore from smnswr_certificates where " & _
-                                                          "smnswr_certs_Hash=?", connDB)
+                                        Dim db As New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_Ignore from fenteno_certificates where " & _
+                                                          "fenteno_certs_Hash=?", connDB)
                                         db.SelectCommand.Parameters.AddWithValue("@Hash", Convert.ToString(grdAllCertificates.Rows(e.RowIndex).Cells("grdHash").Value))
                                         Dim dbCommand As OdbcCommandBuilder = New OdbcCommandBuilder(db)
                                         'Populate the data table
@@ -283,7 +283,7 @@ Partial Public Class frmManageCertificates
                                         If dtCerts.Rows.Count > 0 Then
                                             'Change all the certs with that hash value
                                             For Each dr As DataRow In dtCerts.Rows
-                                                dr("smnswr_certs_Ignore") = False
+                                                dr("fenteno_certs_Ignore") = False
                                             Next
                                             'Update the database
                                             Try
@@ -313,7 +313,7 @@ Partial Public Class frmManageCertificates
                                         MsgBox("There was an error removing ignored status.", MsgBoxStyle.Critical, "Remove ignored everywhere")
                                     End If
                             End Select
-                            subCloseDBConnection(connDB, logger)
+                            clsCertInfo.subCloseDBConnection(connDB, logger)
                         End If 'If Connection is open
                     End If 'Connection not nothing
                 Catch ex As Exception
@@ -330,7 +330,7 @@ Partial Public Class frmManageCertificates
     End Sub
 
     Private Sub btnExpiringOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpiringOnly.Click
-        fcnCheckForExpiringCertificates(connDB, logger)
+        clsCertInfo.fcnCheckForExpiringCertificates(connDB, logger)
     End Sub
 
     ''' <summary>
@@ -409,16 +409,16 @@ Partial Public Class frmManageCertificates
                 bLoading = False
             Case "IssuedBy"
                 ' Only issuers of certificates that are not ignored are offered.
-                dt = fcnPullDataFromDB(connDB, "Select distinct smnswr_certs_IssuedBy from smnswr_certificates where smnswr_certs_Ignore=0", logger)
+                dt = clsCertInfo.fcnPullDataFromDB(connDB, "Select distinct fenteno_certs_IssuedBy from fenteno_certificates where fenteno_certs_Ignore=0", logger)
                 bLoading = True
                 lstCertView.DataSource = dt
-                lstCertView.DisplayMember = "smnswr_certs_IssuedBy"
+                lstCertView.DisplayMember = "fenteno_certs_IssuedBy"
                 bLoading = False
             Case "IssuedTo"
-                dt = fcnPullDataFromDB(connDB, "Select distinct smnswr_certs_IssuedTo from smnswr_certificates where smnswr_certs_Ignore=0", logger)
+                dt = clsCertInfo.fcnPullDataFromDB(connDB, "Select distinct fenteno_certs_IssuedTo from fenteno_certificates where fenteno_certs_Ignore=0", logger)
                 bLoading = True
                 lstCertView.DataSource = dt
-                lstCertView.DisplayMember = "smnswr_certs_IssuedTo"
+                lstCertView.DisplayMember = "fenteno_certs_IssuedTo"
                 bLoading = False
             Case "Ignored Certificates"
                 ' Columns are hidden before the load, so the grid fills with the layout of the
@@ -429,17 +429,17 @@ Partial Public Class frmManageCertificates
                 subHideGridColumns()
                 subGetCertificates(cmbCertView.Text, Nothing)
             Case "Hosts"
-                dt = fcnPullDataFromDB(connDB, "Select smnswr_host_Name from smnswr_host", logger)
+                dt = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_host_Name from fenteno_host", logger)
                 For Each drHosts In dt.Rows
-                    lstCertView.Items.Add(drHosts("smnswr_host_Name"))
+                    lstCertView.Items.Add(drHosts("fenteno_host_Name"))
                 Next
             Case "Owners"
-                dt = fcnPullDataFromDB(connDB, "Select smnswr_owner_Name from smnswr_owner", logger)
+                dt = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_owner_Name from fenteno_owner", logger)
                 ' Sorted is on for this view, so "<blank>" is placed by sort order, not kept
                 ' first.
                 lstCertView.Items.Add("<blank>")
                 For Each drOwners In dt.Rows
-                    lstCertView.Items.Add(drOwners("smnswr_owner_Name"))
+                    lstCertView.Items.Add(drOwners("fenteno_owner_Name"))
                 Next
             Case "Unprocessed Certificates"
                 subHideGridColumns()

@@ -83,8 +83,8 @@ Public Class frmOwnerAdmin
                     Application.DoEvents()
                     If txtOwnerID.Text.Length > 0 Then
                         'Update this owner
-                        dtaConfig = New Data.Odbc.OdbcDataAdapter("Select smnswr_owner_GUID,smnswr_owner_Name,smnswr_owner_FirstName," _
-                                                               & "smnswr_owner_LastName,smnswr_owner_Email,smnswr_owner_Phone from smnswr_Owner where smnswr_owner_GUID=?", connDB)
+                        dtaConfig = New Data.Odbc.OdbcDataAdapter("Select fenteno_owner_GUID,fenteno_owner_Name,fenteno_owner_FirstName," _
+                                                               & "fenteno_owner_LastName,fenteno_owner_Email,fenteno_owner_Phone from fenteno_Owner where fenteno_owner_GUID=?", connDB)
                         ' ODBC binds "?" placeholders by position, so the parameter name is not
                         ' used; adding more parameters must follow the order of the "?" marks.
                         dtaConfig.SelectCommand.Parameters.AddWithValue("@OwnerID", txtOwnerID.Text)
@@ -97,8 +97,8 @@ Public Class frmOwnerAdmin
                         drConfig = dtConfig.Rows(0)
                     Else
                         'Add owner to database
-                        dtaConfig = New Data.Odbc.OdbcDataAdapter("Select smnswr_owner_GUID,smnswr_owner_Name,smnswr_owner_FirstName," _
-                                                               & "smnswr_owner_LastName,smnswr_owner_Email,smnswr_owner_Phone from smnswr_Owner", connDB)
+                        dtaConfig = New Data.Odbc.OdbcDataAdapter("Select fenteno_owner_GUID,fenteno_owner_Name,fenteno_owner_FirstName," _
+                                                               & "fenteno_owner_LastName,fenteno_owner_Email,fenteno_owner_Phone from fenteno_Owner", connDB)
                         ' The whole owner table is filled here so that NewRow gets the table's
                         ' columns. The GUID column is not set on the new row.
                         cbConfig = New Data.Odbc.OdbcCommandBuilder(dtaConfig)
@@ -107,11 +107,11 @@ Public Class frmOwnerAdmin
                     End If
 
                     With drConfig
-                        .Item("smnswr_owner_Name") = txtOwnerUserName.Text
-                        .Item("smnswr_owner_FirstName") = txtOwnerFirstName.Text
-                        .Item("smnswr_owner_LastName") = txtOwnerLastName.Text
-                        .Item("smnswr_owner_Email") = txtOwnerEmailAddress.Text
-                        .Item("smnswr_owner_Phone") = txtOwnerPhoneNumber.Text
+                        .Item("fenteno_owner_Name") = txtOwnerUserName.Text
+                        .Item("fenteno_owner_FirstName") = txtOwnerFirstName.Text
+                        .Item("fenteno_owner_LastName") = txtOwnerLastName.Text
+                        .Item("fenteno_owner_Email") = txtOwnerEmailAddress.Text
+                        .Item("fenteno_owner_Phone") = txtOwnerPhoneNumber.Text
 
                         ' Only a new row is added; an existing row already belongs to the table
                         ' and is sent as an update because its fields changed.
@@ -168,7 +168,7 @@ Public Class frmOwnerAdmin
                         If connDB.State.ToString = "Open" Then
                             ' Single quotes are doubled for the SQL literal, so O'Neil becomes
                             ' O''Neil.
-                            blnSuccess = clsCertInfo.fcnDeleteFromDB(connDB, "Delete from smnswr_owner where smnswr_owner_GUID='" & txtOwnerID.Text.Replace("'", "''") & "'", logger)
+                            blnSuccess = clsCertInfo.fcnDeleteFromDB(connDB, "Delete from fenteno_owner where fenteno_owner_GUID='" & txtOwnerID.Text.Replace("'", "''") & "'", logger)
                             If blnSuccess Then
                                 stsLabel.Text = "Deleted"
                                 ' The list is reloaded before the fields are cleared.
@@ -208,17 +208,17 @@ Public Class frmOwnerAdmin
                 If Not IsNothing(connDB) Then
                     If connDB.State.ToString = "Open" Then
                         'Get owner information from the database
-                        dta = clsCertInfo.fcnPullDataFromDB(connDB, "Select smnswr_owner_GUID,smnswr_owner_Name,smnswr_owner_FirstName," _
-                                                                & "smnswr_owner_LastName,smnswr_owner_Email,smnswr_owner_Phone from smnswr_Owner" _
-                                                                & " Where smnswr_owner_Name='" & lstOwnerList.Items(lstOwnerList.SelectedIndex).ToString.Replace("'", "''") & "'", logger)
+                        dta = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_owner_GUID,fenteno_owner_Name,fenteno_owner_FirstName," _
+                                                                & "fenteno_owner_LastName,fenteno_owner_Email,fenteno_owner_Phone from fenteno_Owner" _
+                                                                & " Where fenteno_owner_Name='" & lstOwnerList.Items(lstOwnerList.SelectedIndex).ToString.Replace("'", "''") & "'", logger)
                         If Not IsNothing(dta) Then
                             If dta.Rows.Count > 0 Then
-                                txtOwnerID.Text = (dta.Rows(0)("smnswr_owner_GUID").ToString)
-                                txtOwnerUserName.Text = dta.Rows(0)("smnswr_owner_Name").ToString
-                                txtOwnerFirstName.Text = dta.Rows(0)("smnswr_owner_FirstName").ToString
-                                txtOwnerLastName.Text = dta.Rows(0)("smnswr_owner_LastName").ToString
-                                txtOwnerEmailAddress.Text = dta.Rows(0)("smnswr_owner_Email").ToString
-                                txtOwnerPhoneNumber.Text = dta.Rows(0)("smnswr_owner_Phone").ToString
+                                txtOwnerID.Text = (dta.Rows(0)("fenteno_owner_GUID").ToString)
+                                txtOwnerUserName.Text = dta.Rows(0)("fenteno_owner_Name").ToString
+                                txtOwnerFirstName.Text = dta.Rows(0)("fenteno_owner_FirstName").ToString
+                                txtOwnerLastName.Text = dta.Rows(0)("fenteno_owner_LastName").ToString
+                                txtOwnerEmailAddress.Text = dta.Rows(0)("fenteno_owner_Email").ToString
+                                txtOwnerPhoneNumber.Text = dta.Rows(0)("fenteno_owner_Phone").ToString
                             End If
                         Else
                             ' A null table is reported as a connection problem.

@@ -76,7 +76,7 @@ Public Class frmReassign
 
             If Not IsNothing(odbc_conn) AndAlso odbc_conn.State.ToString = "Open" Then
                 'Get a list of Collectors of the same type except for the current collector
-                dt_collectors = clsCertInfo.fcnPullDataFromDB(odbc_conn, "Select smnswr_agent_GUID,smnswr_agent_Server_Agent from smnswr_agent where (smnswr_agent_Type ='" & lblCollectorType.Text.Replace("'", "''") & "' and smnswr_agent_Server_Agent <> '" & lblCurrentCollector.Text.Replace("'", "''") & "')", logger)
+                dt_collectors = clsCertInfo.fcnPullDataFromDB(odbc_conn, "Select fenteno_agent_GUID,fenteno_agent_Server_Agent from fenteno_agent where (fenteno_agent_Type ='" & lblCollectorType.Text.Replace("'", "''") & "' and fenteno_agent_Server_Agent <> '" & lblCurrentCollector.Text.Replace("'", "''") & "')", logger)
                 ' This counts jobs for every collector in one query, and each row is then matched
                 ' by its ID below.
                 dt_collectorjobcount = clsCertInfo.fcnPullDataFromDB(odbc_conn, "Select smnswr_scan_AgentID, Count(smnswr_scan_AgentID) as collector_count from smnswr_scanlist group by smnswr_scan_AgentID", logger)
@@ -89,13 +89,13 @@ Public Class frmReassign
                             For Each dr_collectorjobcount In dt_collectorjobcount.Rows
                                 ' The count query only returns collectors that own jobs, so a
                                 ' collector with no match keeps the count of 0.
-                                If dr_collector.Item("smnswr_agent_GUID") = dr_collectorjobcount.Item("smnswr_scan_AgentID") Then
+                                If dr_collector.Item("fenteno_agent_GUID") = dr_collectorjobcount.Item("smnswr_scan_AgentID") Then
                                     collectorscancount = dr_collectorjobcount.Item("collector_count")
                                     Exit For
                                 End If
                             Next
 
-                            grdCollectors.Rows.Add(dr_collector.Item("smnswr_agent_GUID"), dr_collector.Item("smnswr_agent_Server_Agent"), collectorscancount)
+                            grdCollectors.Rows.Add(dr_collector.Item("fenteno_agent_GUID"), dr_collector.Item("fenteno_agent_Server_Agent"), collectorscancount)
                         Next
                         ' No collector starts selected, so the button stays disabled until a
                         ' target is chosen.
