@@ -10,7 +10,9 @@ Partial Public Class frmManageCertificates
 	Private Sub grdAllCertificates_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdAllCertificates.CellMouseClick
 
 		'Send to method to check if it is the ignore checkbox
-		subSetIgnoreFlag(e)
+		' Run once the grid has finished its own click handling: the method may remove the clicked row,
+		' and the grid still reads that row after this event.
+		Me.BeginInvoke(New Action(Of DataGridViewCellMouseEventArgs)(AddressOf subSetIgnoreFlag), e)
 	End Sub
 
 	Public Sub subGetNextPageOfCertificates(Optional ByVal strSelectedEntry As String = "")
