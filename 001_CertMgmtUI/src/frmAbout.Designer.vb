@@ -91,7 +91,7 @@ Partial Class frmAbout
         Me.MinimizeBox = False
         Me.Name = "frmAbout"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "About SSL Certificate Management"
         Me.ResumeLayout(False)
 

@@ -65,7 +65,7 @@ Partial Class frmCMLog
         Me.Controls.Add(Me.txtLog)
         Me.Controls.Add(Me.lblLogFile)
         Me.Name = "frmCMLog"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Certificate Management Log"
         Me.ResumeLayout(False)
         Me.PerformLayout()

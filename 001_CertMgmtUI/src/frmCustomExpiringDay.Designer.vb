@@ -79,7 +79,7 @@ Partial Class frmCustomExpiringDay
         Me.MinimizeBox = False
         Me.Name = "frmCustomExpiringDay"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Expiring within (days)"
         CType(Me.numDays, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -117,7 +117,8 @@ Partial Public Class frmManageCertificates
 							.Cells("grdIssuedTo").Value = rowFENTENOCert.Item("cview_issuedto").ToString
 							.Cells("grdIssuer").Value = rowFENTENOCert.Item("cview_issuer").ToString
 							.Cells("grdSubject").Value = rowFENTENOCert.Item("cview_subject").ToString
-							.Cells("grdIgnored").Value = rowFENTENOCert.Item("cview_ignored")
+							' As a CheckState, like the clicks set it: the check box cell draws no number as checked.
+							.Cells("grdIgnored").Value = CType(CInt(rowFENTENOCert.Item("cview_ignored")), CheckState)
 							If Not (IsDBNull(rowFENTENOCert.Item("cview_StartDate"))) Then
 								.Cells("grdStartDate").Value = FormatDateTime(CDate(rowFENTENOCert.Item("cview_StartDate")), DateFormat.ShortDate)
 							End If
