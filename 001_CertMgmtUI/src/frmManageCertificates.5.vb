@@ -358,6 +358,8 @@ Partial Public Class frmManageCertificates
         If cmbCertView.SelectedIndex = -1 Then Exit Sub
 
         'Clear out the list view
+        ' Clearing can select an old entry on the way (Mono does), which the list's handler must not load.
+        bLoading = True
         lstCertView.ClearSelected()
         ' The data source must be detached before Items.Clear; Windows Forms refuses to change
         ' Items while a ListBox is data-bound, and the Hosts and Owners views fill Items directly.
@@ -367,6 +369,7 @@ Partial Public Class frmManageCertificates
         ' Each view starts sorted with multiple selection; the Expiring view overrides both.
         lstCertView.Sorted = True
         lstCertView.SelectionMode = SelectionMode.MultiExtended
+        bLoading = False
 
         'Reset fields
         subClearCertFields()
