@@ -10,7 +10,9 @@ Partial Public Class frmManageCertificates
 	Private Sub grdAllCertificates_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdAllCertificates.CellMouseClick
 
 		'Send to method to check if it is the ignore checkbox
-		subSetIgnoreFlag(e)
+		' Run once the grid has finished its own click handling: the method may remove the clicked row,
+		' and the grid still reads that row after this event.
+		Me.BeginInvoke(New Action(Of DataGridViewCellMouseEventArgs)(AddressOf subSetIgnoreFlag), e)
 	End Sub
 
 	Public Sub subGetNextPageOfCertificates(Optional ByVal strSelectedEntry As String = "")
@@ -28,7 +30,7 @@ Partial Public Class frmManageCertificates
 		For Each grdColumn As DataGridViewColumn In grdAllCertificates.Columns
 			' Rows come back in the order given by strSQLOrderBy, so no column should show a sort
 			' arrow from an earlier grid sort.
-			grdColumn.HeaderCell.SortGlyphDirection = SortOrder.None
+			grdColumn.HeaderCell.SortGlyphDirection = System.Windows.Forms.SortOrder.None
 		Next
 
 		' Lets the cleared grid repaint before the database call. Other queued events also run
@@ -115,7 +117,8 @@ Partial Public Class frmManageCertificates
 							.Cells("grdIssuedTo").Value = rowFENTENOCert.Item("cview_issuedto").ToString
 							.Cells("grdIssuer").Value = rowFENTENOCert.Item("cview_issuer").ToString
 							.Cells("grdSubject").Value = rowFENTENOCert.Item("cview_subject").ToString
-							.Cells("grdIgnored").Value = rowFENTENOCert.Item("cview_ignored")
+							' As a CheckState, like the clicks set it: the check box cell draws no number as checked.
+							.Cells("grdIgnored").Value = CType(CInt(rowFENTENOCert.Item("cview_ignored")), CheckState)
 							If Not (IsDBNull(rowFENTENOCert.Item("cview_StartDate"))) Then
 								.Cells("grdStartDate").Value = FormatDateTime(CDate(rowFENTENOCert.Item("cview_StartDate")), DateFormat.ShortDate)
 							End If
