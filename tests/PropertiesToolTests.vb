@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports CMPropertiesFile
 Imports Xunit
 
@@ -13,22 +12,6 @@ Public Class PropertiesToolTests
         Dim form As New frmProperties
         form.Show()
         Return form
-    End Function
-
-    ''' <summary>Runs an action and returns the text of each message box it shows, closing each at once.</summary>
-    Private Shared Function Messages(action As Action) As List(Of String)
-        Dim shown As New List(Of String)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-                                       shown.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                       box.Close()
-                                   Next
-                               End Sub
-        timer.Start()
-        action()
-        timer.Stop()
-        Return shown
     End Function
 
     <Fact>
@@ -83,7 +66,7 @@ Public Class PropertiesToolTests
         form.txtODBCUserID.Text = "certmgmt"
         form.txtODBCPassword.Text = "certmgmt"
         form.txtODBCRetypePassword.Text = "certmgmt"
-        Assert.Equal({"Properties file saved!"}, Messages(AddressOf form.btnODBCSavePropertiesfile.PerformClick))
+        Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnODBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
 
         Assert.DoesNotContain(">certmgmt</Password>", File.ReadAllText(odbcFile))
         Dim sec As New clsCertificateClasses.clsSecurity
@@ -91,10 +74,10 @@ Public Class PropertiesToolTests
         Assert.Equal({TestDb.Connection, "certmgmt", "certmgmt", "MYSQL"}, {sec.strConnection, sec.strUserID, sec.strPassword, sec.strDBType})
         Assert.Equal(ConnectionState.Open, sec.fcnOpenDBConnection(logger).State)
 
-        Assert.Equal({"Connection Succeeded!"}, Messages(AddressOf form.btnODBCTest.PerformClick))
+        Assert.Equal({"Connection Succeeded!"}, Dialogs(AddressOf form.btnODBCTest.PerformClick).Select(Function(d) d.Text))
         form.txtODBCPassword.Text = "wrong"
         form.txtODBCRetypePassword.Text = "wrong"
-        Dim failed As String = Messages(AddressOf form.btnODBCTest.PerformClick).Single
+        Dim failed As String = Dialogs(AddressOf form.btnODBCTest.PerformClick).Select(Function(d) d.Text).Single
         Assert.StartsWith("Connection failed! Error:", failed)
         Assert.Contains("Access denied", failed)
         form.Close()
@@ -124,7 +107,7 @@ Public Class PropertiesToolTests
         form.subJDBCReadCollectorFile()
         Assert.Equal("North_Java", form.txtCollectorName.Text)
         Assert.Equal("jdbc:mysql://localhost:3306/" & TestDb.Database, form.txtJDBCConnection.Text)
-        Assert.Equal({"Properties file saved!"}, Messages(AddressOf form.btnJDBCSavePropertiesfile.PerformClick))
+        Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnJDBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
         Assert.False(File.Exists(Path.Combine(TestDb.Folder, "CollectorName.dat")))
 
         Dim reopened = NewForm()
@@ -136,10 +119,10 @@ Public Class PropertiesToolTests
         reopened.Close()
 
         ' The test shows a message only when connectiontest.jar fails.
-        Assert.Empty(Messages(AddressOf form.btnJDBCTestConnection.PerformClick))
+        Assert.Empty(Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick))
         form.txtJDBCPassword.Text = "wrong"
         form.txtJDBCRetypePassword.Text = "wrong"
-        Dim failed As String = Messages(AddressOf form.btnJDBCTestConnection.PerformClick).Single
+        Dim failed As String = Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single
         Assert.StartsWith("There was an error executing java: Connection failed:", failed)
         Assert.Contains("Access denied", failed)
         form.Close()

@@ -32,27 +32,6 @@ Public Class ServiceManagerTests
         Return DirectCast(Ctl(form, "StatusStrip1"), StatusStrip).Items("lblStatus").Text
     End Function
 
-    ''' <summary>Runs action, closing each message box it shows; returns their captions.</summary>
-    Private Shared Function Shown(action As Action) As List(Of String)
-        Dim captions As New List(Of String)
-        Dim cwd As String = Directory.GetCurrentDirectory()
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
-                                           captions.Add(box.Text)
-                                           box.Close()
-                                       Next
-                                   End Sub
-            timer.Start()
-            Try
-                action()
-            Finally
-                Directory.SetCurrentDirectory(cwd)
-            End Try
-        End Using
-        Return captions
-    End Function
-
     <Fact>
     Public Sub CollectorNameIsWrittenOnInstallAndReadByTheLibrary()
         Dim dir As String = NewFolder("CertMgmtCollectorW.exe")
@@ -60,13 +39,13 @@ Public Class ServiceManagerTests
         Using form As New WCServiceManager.frmWCServiceManager
             Ctl(form, "txtServiceLocation").Text = dir
             ' each change of the name runs the status check, which reports its error
-            Assert.Equal({"Determine Collector install status"}, Shown(Sub() Ctl(form, "txtAgentName").Text = " North "))
-            Assert.Empty(Shown(AddressOf form.subInstallService))
+            Assert.Equal({"Determine Collector install status"}, Dialogs(Sub() Ctl(form, "txtAgentName").Text = " North ").Select(Function(d) d.Caption))
+            Assert.Empty(Dialogs(AddressOf form.subInstallService))
             Assert.Equal("Service Installed!", Status(form))
             Assert.Equal("North", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
 
             ' no name: the element is left out and the collector keeps its default name
-            Shown(Sub() Ctl(form, "txtAgentName").Text = "")
+            Dialogs(Sub() Ctl(form, "txtAgentName").Text = "")
             form.subWriteAgentNameFile()
             Assert.Equal("WCollector1", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
         End Using
@@ -76,11 +55,11 @@ Public Class ServiceManagerTests
     Public Sub JavaCollectorInstallLoadsTheWrapperFromTheChosenFolder()
         Using form As New JCServiceManager.frmJCServiceManager
             Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.exe")
-            Assert.Empty(Shown(AddressOf form.subInstallService))
+            Assert.Empty(Dialogs(AddressOf form.subInstallService))
             Assert.Equal("Service Installed!", Status(form))
 
             Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.dll")
-            Assert.Equal({"Error during service install"}, Shown(AddressOf form.subInstallService))
+            Assert.Equal({"Error during service install"}, Dialogs(AddressOf form.subInstallService).Select(Function(d) d.Caption))
             Assert.Equal("Installing Service...", Status(form))
         End Using
     End Sub
@@ -89,11 +68,11 @@ Public Class ServiceManagerTests
     Public Sub JavaCollectorUninstallLoadsTheWrapperFromTheChosenFolder()
         Using form As New JCServiceManager.frmJCServiceManager
             Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.exe")
-            Assert.Empty(Shown(AddressOf form.subUninstallService))
+            Assert.Empty(Dialogs(AddressOf form.subUninstallService))
             Assert.Equal("Service Uninstalled!", Status(form))
 
             Ctl(form, "txtServiceLocation").Text = NewFolder("JCServiceWrapper.dll")
-            Assert.Equal({"Error during service uninstall"}, Shown(AddressOf form.subUninstallService))
+            Assert.Equal({"Error during service uninstall"}, Dialogs(AddressOf form.subUninstallService).Select(Function(d) d.Caption))
             Assert.Equal("Uninstalling Service...", Status(form))
         End Using
     End Sub

@@ -13,52 +13,8 @@ Imports Xunit
 ''' </summary>
 Public Class UiTests
 
-    ''' <summary>Texts of the dialogs answered so far (their labels), for assertions.</summary>
-    Private ReadOnly seen As New List(Of String)
-
-    Private Shared Sub OnUi(body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        t.Join()
-        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
-    End Sub
-
-    ''' <summary>Clicks the named buttons, in order, on the modal dialogs that open next.</summary>
-    Private Sub Answer(ParamArray buttons() As String)
-        Dim queue As New Queue(Of String)(buttons)
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If Not f.Modal OrElse queue.Count = 0 Then Continue For
-                                       Dim all = Descendants(f).ToList()
-                                       Dim button = all.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = queue.Peek())
-                                       If button Is Nothing Then Continue For
-                                       seen.Add(String.Join("|", all.OfType(Of Label).Select(Function(l) l.Text)) & "|" & f.Text)
-                                       queue.Dequeue()
-                                       button.PerformClick()
-                                       Exit For
-                                   Next
-                                   If queue.Count = 0 Then timer.Stop()
-                               End Sub
-        timer.Start()
-    End Sub
-
-    Private Shared Iterator Function Descendants(c As Control) As IEnumerable(Of Control)
-        For Each child As Control In c.Controls
-            Yield child
-            For Each d In Descendants(child)
-                Yield d
-            Next
-        Next
-    End Function
+    ''' <summary>What the dialogs answered so far said, for assertions.</summary>
+    Private ReadOnly seen As New List(Of (Text As String, Caption As String))
 
     ''' <summary>250 certificates: GUID n ends n*3-60 days from today, owner n mod 4 (0 = none), host 1 + n mod 3, hash n mod 200.</summary>
     Private Shared Sub Seed()
@@ -79,9 +35,8 @@ Public Class UiTests
             log4net.Config.XmlConfigurator.Configure(New FileInfo(Path.Combine(TestDb.Folder, "log4net.config")))
         End If
         modRegistry.subSaveKeyValue("RowsPerPage", rowsPerPage)
-        Answer("Continue")
         Dim frm = Global.CertMgmtUI.My.MyProject.Forms.frmManageCertificates
-        frm.Show()
+        seen.AddRange(Dialogs(AddressOf frm.Show, "Continue"))
         Return frm
     End Function
 
@@ -118,7 +73,7 @@ Public Class UiTests
         OnUi(Sub()
                  Seed()
                  Dim frm = Start()
-                 Assert.Contains("Evaluation period: 90 days remaining.", seen.Single())
+                 Assert.Contains("Evaluation period: 90 days remaining.", seen.Single().Text)
                  Dim key = CStr(Scalar("SELECT fenteno_notify_Key FROM fenteno_notification"))
                  Assert.Equal(CStr(DateDiff("d", modCertMgmt.clsCertInfo.STARTDATE, Format(Now(), "Short Date"))), modCertMgmt.clsCertInfo.fcnDecrypt(key, TestDb.logger))
                  Assert.Equal(90, modCertMgmt.lngEval)
@@ -164,8 +119,7 @@ Public Class UiTests
                  ' Custom... asks for the number of days
                  View(frm, "Expiring...")
                  Global.CertMgmtUI.My.MyProject.Forms.frmCustomExpiringDay.numDays.Value = 100
-                 Answer("OK")
-                 View(frm, "Expiring...", "Custom...")
+                 Dialogs(Sub() View(frm, "Expiring...", "Custom..."), "OK")
                  Assert.Equal(100, frm.iExpiringListDay)
                  Assert.Equal(33, Total(frm))
                  frm.Close()
@@ -295,23 +249,20 @@ Public Class UiTests
                  frm.grdAllCertificates.Rows(1).Cells("grdIgnoreEverywhere").Value = CheckState.Unchecked
                  ClickCell(frm, frm.grdIgnoreEverywhere, 1)          ' an entry for the hash is not added twice
                  Assert.Equal(1L, entries())
-                 Answer("No")
-                 ClickCell(frm, frm.grdIgnoreEverywhere, 1)          ' checked: asks before removing
+                 seen.AddRange(Dialogs(Sub() ClickCell(frm, frm.grdIgnoreEverywhere, 1), "No"))          ' checked: asks before removing
                  Assert.Equal(1L, entries())
-                 Answer("Yes")
-                 ClickCell(frm, frm.grdIgnoreEverywhere, 1)
+                 seen.AddRange(Dialogs(Sub() ClickCell(frm, frm.grdIgnoreEverywhere, 1), "Yes"))
                  Assert.Equal(0L, entries())
                  Assert.Equal(0L, ignored())
                  ' again, then remove it from the Ignored Everywhere view: the entry goes by GUID, the flags by hash
                  ClickCell(frm, frm.grdIgnoreEverywhere, 1)
                  View(frm, "Ignored Everywhere")
                  Assert.Equal(1, frm.grdAllCertificates.Rows.Count)
-                 Answer("Yes")
-                 ClickCell(frm, frm.grdIgnored, 0)
+                 seen.AddRange(Dialogs(Sub() ClickCell(frm, frm.grdIgnored, 0), "Yes"))
                  Assert.Equal(0L, entries())
                  Assert.Equal(0L, ignored())
                  Assert.Equal(0, frm.grdAllCertificates.Rows.Count)
-                 Assert.Equal(3, seen.Where(Function(s) s.EndsWith("|Stop ignoring certificate")).Count())
+                 Assert.Equal(3, seen.Where(Function(s) s.Caption = "Stop ignoring certificate").Count())
                  frm.Close()
              End Sub)
     End Sub
@@ -323,16 +274,14 @@ Public Class UiTests
                  Dim frm = Start()
                  View(frm, "Active Certificates")
                  SelectRows(frm, 0, 1)
-                 Answer("Yes")
                  Dim keyDown = GetType(frmManageCertificates).GetMethod("grdAllCertificates_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                 keyDown.Invoke(frm, {frm.grdAllCertificates, New KeyEventArgs(Keys.Delete)})
+                 Dialogs(Sub() keyDown.Invoke(frm, {frm.grdAllCertificates, New KeyEventArgs(Keys.Delete)}), "Yes")
                  Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM fenteno_certificates WHERE fenteno_certs_GUID IN (1, 2)")))
                  Assert.Equal(248L, CLng(Scalar("SELECT COUNT(*) FROM fenteno_certificates")))
                  Assert.Equal(98, frm.grdAllCertificates.Rows.Count)
                  View(frm, "Unprocessed Certificates")
                  SelectRows(frm, 0)
-                 Answer("Yes")
-                 frm.btnDeleteSelectedCerts.PerformClick()
+                 Dialogs(AddressOf frm.btnDeleteSelectedCerts.PerformClick, "Yes")
                  Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM fenteno_certificatestemp")))
                  frm.btnDeleteAll.PerformClick()
                  Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM fenteno_certificatestemp")))
@@ -408,11 +357,9 @@ Public Class UiTests
                  Dim frm = Start()
                  View(frm, "Active Certificates")
                  frm.SaveFileDialog1.FileName = page
-                 Answer("Save")
-                 frm.CurrentPageToolStripMenuItem.PerformClick()
+                 Dialogs(AddressOf frm.CurrentPageToolStripMenuItem.PerformClick, "Save")
                  frm.SaveFileDialog1.FileName = all
-                 Answer("Yes", "Save")
-                 frm.TotalResultSetToolStripMenuItem.PerformClick()
+                 Dialogs(AddressOf frm.TotalResultSetToolStripMenuItem.PerformClick, "Yes", "Save")
                  frm.Close()
              End Sub)
         Dim pageLines = File.ReadAllLines(page)
@@ -449,9 +396,7 @@ Public Class UiTests
                  Finally
                      Environment.CurrentDirectory = before
                  End Try
-                 Answer("OK")
-                 frm.AboutToolStripMenuItem.PerformClick()
-                 Assert.Contains("|ExampleSoft|Version ", seen.Last())
+                 Assert.Contains("|ExampleSoft|Version ", Dialogs(AddressOf frm.AboutToolStripMenuItem.PerformClick, "OK").Last().Text)
                  frm.Close()
              End Sub)
         Directory.Delete(tool, True)
@@ -471,9 +416,8 @@ Public Class UiTests
              End Sub)
         Assert.Equal("250", modRegistry.fcnLoadKeyValue("RowsPerPage"))
         OnUi(Sub()
-                 Answer("Continue")
                  Dim frm = Global.CertMgmtUI.My.MyProject.Forms.frmManageCertificates
-                 frm.Show()
+                 Dialogs(AddressOf frm.Show, "Continue")
                  Assert.Equal("250", frm.cmbRowsPerPage.Text)
                  Assert.Equal(177, frm.grdHost.Width)
                  Assert.Equal(301, frm.SplitContainer1.SplitterDistance)
