@@ -129,7 +129,7 @@ Public Class ProcessEngineTests
     End Sub
 
     ''' <summary>A minimal SMTP server on a free local port; keeps each message as "recipient|data".</summary>
-    Private Class SmtpSink
+    Friend Class SmtpSink
         Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
         Public ReadOnly Messages As New Concurrent.ConcurrentBag(Of String)
         Public ReadOnly Property Port As Integer

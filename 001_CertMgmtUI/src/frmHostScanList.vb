@@ -540,7 +540,8 @@ Public Class frmHostScanList
 					If Not IsNothing(dtCertificateInfo) Then
 						If dtCertificateInfo.Rows.Count > 0 Then
 							For Each dRow As DataRow In dtCertificateInfo.Rows
-								grdList.Rows.Add(dRow("agview_GUID"), dRow("agview_scanname"), dRow("agview_agentname"), dRow("agview_Enabled"), dRow("agview_NextRun"))
+								' The flag goes in as a CheckState, like the Enabled click sets it: the check box cell draws no number as checked.
+								grdList.Rows.Add(dRow("agview_GUID"), dRow("agview_scanname"), dRow("agview_agentname"), CType(CInt(dRow("agview_Enabled")), CheckState), dRow("agview_NextRun"))
 							Next
 							'clear selection
 							grdList.ClearSelection()

@@ -216,7 +216,8 @@ Public Class frmPasswords
         grdKeystorePasswords.ClearSelection()
     End Sub
 
-    Private Sub grdKeystorePasswords_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdKeystorePasswords.CellEnter
+    ' CellClick too: Mono raises no CellEnter when the grid gets focus, so the row that is already current could not be chosen.
+    Private Sub grdKeystorePasswords_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdKeystorePasswords.CellEnter, grdKeystorePasswords.CellClick
         ' Grid filling at load raises CellEnter, and this skips it.
         If bLoading Then GoTo get_out
         'User selected a row...show selected attributes in fields
