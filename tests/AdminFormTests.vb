@@ -121,7 +121,7 @@ Public Class AdminFormTests
 
     <Fact>
     Public Sub NotificationSettingsAreSavedWithTheirPasswordEncryptedReloadedAndTestedAndTheScheduleKept()
-        Dim sink As New ProcessEngineTests.SmtpSink()
+        Dim sink As New SmtpSink()
         OnUi(Sub()
                  Dim frm = Start()
                  Link(frm.lnklblAdminNotifications)

@@ -1,7 +1,5 @@
 Imports System.ComponentModel
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Threading
 Imports CertMgmtUI
 Imports Xunit
@@ -292,58 +290,20 @@ Public Class UiTests
 
     <Fact>
     Public Sub SendNowMailsEachOwnerTheirExpiringCertificates()
-        Dim mails As New List(Of String)
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim sink As New Thread(Sub()
-                                   Try
-                                       Do
-                                           Using client = listener.AcceptTcpClient(), stream = client.GetStream(), reader As New StreamReader(stream), writer As New StreamWriter(stream)
-                                               writer.AutoFlush = True
-                                               writer.Write("220 test" & vbCrLf)
-                                               Dim message As String = Nothing
-                                               Do
-                                                   Dim line = reader.ReadLine()
-                                                   If line Is Nothing OrElse line.StartsWith("QUIT") Then Exit Do
-                                                   If message IsNot Nothing Then
-                                                       If line = "." Then
-                                                           SyncLock mails : mails.Add(message) : End SyncLock
-                                                           message = Nothing
-                                                           writer.Write("250 ok" & vbCrLf)
-                                                       Else
-                                                           message &= line & vbLf
-                                                       End If
-                                                   ElseIf line.StartsWith("DATA") Then
-                                                       message = ""
-                                                       writer.Write("354 go" & vbCrLf)
-                                                   Else
-                                                       writer.Write("250 ok" & vbCrLf)
-                                                   End If
-                                               Loop
-                                           End Using
-                                       Loop
-                                   Catch ex As Exception
-                                       ' the listener was stopped
-                                   End Try
-                               End Sub) With {.IsBackground = True}
-        sink.Start()
-        Try
-            OnUi(Sub()
-                     Seed()
-                     Dim frm = Start()
-                     TestDb.Exec("UPDATE fenteno_notification SET fenteno_notify_Server = '127.0.0.1', fenteno_notify_Port = ?, fenteno_notify_Timeout = 100000, " &
-                                 "fenteno_notify_From = 'certs@example.com', fenteno_notify_Subject = 'Expiring', fenteno_notify_Body = 'Soon: <expiring certificates>', " &
-                                 "fenteno_notify_Frequency = 7, fenteno_notify_Start = 30", CType(listener.LocalEndpoint, IPEndPoint).Port)
-                     frm.btnExpiringOnly.PerformClick()
-                     frm.Close()
-                 End Sub)
-        Finally
-            listener.Stop()
-        End Try
+        Dim sink As New SmtpSink
+        OnUi(Sub()
+                 Seed()
+                 Dim frm = Start()
+                 TestDb.Exec("UPDATE fenteno_notification SET fenteno_notify_Server = '127.0.0.1', fenteno_notify_Port = ?, fenteno_notify_Timeout = 30, " &
+                             "fenteno_notify_From = 'certs@example.com', fenteno_notify_Subject = 'Expiring', fenteno_notify_Body = 'Soon: <expiring certificates>', " &
+                             "fenteno_notify_Frequency = 7, fenteno_notify_Start = 30", sink.Port)
+                 frm.btnExpiringOnly.PerformClick()
+                 frm.Close()
+             End Sub)
         ' ending within 30 days (GUID 1-29), with an owner (not GUID mod 4 = 0): 22 certificates of 3 owners
-        Assert.Equal(3, mails.Count)
+        Assert.Equal(3, sink.Messages.Count)
         For Each owner In {"alice", "bob", "carol"}
-            Assert.Single(mails, Function(m) m.Contains("To: " & owner & "@example.com"))
+            Assert.Single(sink.Messages, Function(m) m.StartsWith(owner & "@example.com|"))
         Next
         Assert.Equal(22L, CLng(Scalar("SELECT COUNT(*) FROM fenteno_certificates WHERE fenteno_certs_LastNotifyDate IS NOT NULL")))
     End Sub
