@@ -11,9 +11,10 @@ Public Class ProcessEngineTests
         sec.fcnReadPropertiesFile(Path.Combine(TestDb.Folder, "CertMgmt.properties"), logger)
     End Sub
 
-    ''' <summary>Writes the evaluation value as the UI's first run does, moved by the given days.</summary>
-    Private Sub WriteEvaluation(daysShift As Integer)
-        sec.subWriteCertMgmtRegistrationInformation(Nothing, CStr(DateDiff("d", sec.STARTDATE, Format(Now(), "Short Date")) + daysShift), logger)
+    ''' <summary>Begins the evaluation through the UI's own first-start check.</summary>
+    Private Sub StartEvaluation()
+        CertMgmtUI.modCertMgmt.clsCertInfo.fcnReadPropertiesFile(Path.Combine(TestDb.Folder, "CertMgmt.properties"), logger)
+        CertMgmtUI.modCertMgmt.fcnCheckRegistration()
     End Sub
 
     Private Sub Stage(host As Integer, certPath As String, subject As String, scanned As Date, Optional notAfter As Integer = 200)
@@ -65,7 +66,7 @@ Public Class ProcessEngineTests
 
     <Fact>
     Public Sub ScheduleRunsWhenDueAndAdvancesOrClearsRunNow()
-        WriteEvaluation(0)
+        StartEvaluation()
         Dim t As Date = Today.AddHours(Now.Hour).AddMinutes(Now.Minute)
         Stage(1, "Root", "CN=due.test", t)
         Dim row As DataRow = RunSchedule(t.AddMinutes(-5), 0, 1) ' due: one day on
@@ -83,9 +84,10 @@ Public Class ProcessEngineTests
     <Fact>
     Public Sub RegistrationCheckRefusesMissingOrExpiredEvaluation()
         Assert.Equal("Unable to retrieve registration information!", engine.fcnCheckRegistration())
-        WriteEvaluation(-80)
-        Assert.Equal("Evaluation active: 10 days evaluation remaining.", engine.fcnCheckRegistration())
-        WriteEvaluation(-90)
+        StartEvaluation()
+        Assert.Equal("Evaluation active: 90 days evaluation remaining.", engine.fcnCheckRegistration())
+        ' an evaluation that began 90 days ago
+        sec.subWriteCertMgmtRegistrationInformation(Nothing, CStr(DateDiff("d", sec.STARTDATE, Format(Now(), "Short Date")) - 90), logger)
         Assert.Equal("Evaluation Expired, please register", engine.fcnCheckRegistration())
         ' a due run is then skipped: nothing moved, nothing logged, the schedule still advances
         Stage(1, "Root", "CN=x.test", Now)
