@@ -6,7 +6,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 SUDO=; [ "$(id -u)" = 0 ] || SUDO=sudo
-PKGS="mono-complete xvfb xauth mariadb-server mariadb-client unixodbc odbc-mariadb libmariadb-java default-jdk-headless python3-aiosmtpd openssl"
+PKGS="mono-complete xvfb xauth mariadb-server mariadb-client unixodbc odbc-mariadb libmariadb-java default-jdk-headless python3-aiosmtpd openssl xdotool"
 if ! dpkg -s $PKGS >/dev/null 2>&1; then
   $SUDO apt-get update
   DEBIAN_FRONTEND=noninteractive $SUDO apt-get install -y --no-install-recommends $PKGS

@@ -21,6 +21,15 @@ Public Module TestUi
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
+    ''' <summary>Runs xdotool on the test's X display (mouse and window search) and returns what it printed.</summary>
+    Public Function Xdo(ParamArray args() As Object) As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", args.Select(Function(a) """" & CStr(a) & """"))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim out = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return out
+        End Using
+    End Function
+
     Public Iterator Function Descendants(c As Control) As IEnumerable(Of Control)
         For Each child As Control In c.Controls
             Yield child

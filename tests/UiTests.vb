@@ -335,12 +335,6 @@ Public Class UiTests
 
     <Fact>
     Public Sub ToolsAndHelpOpenTheLogThePropertiesToolAndAbout()
-        Dim tool = Path.Combine(Path.GetTempPath(), "ui-tool-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(tool)
-        ' the properties tool is started by its bare name and waited for; here a script stands in for it
-        File.WriteAllText(Path.Combine(tool, "CMPropertiesFile.exe"), "#!/bin/sh" & vbLf & "sleep 1; echo ran > ran.txt" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(tool, "CMPropertiesFile.exe")).WaitForExit()
-        Dim before = Environment.CurrentDirectory
         OnUi(Sub()
                  Seed()
                  Dim frm = Start()
@@ -349,17 +343,48 @@ Public Class UiTests
                  Assert.Equal(Path.Combine(TestDb.Folder, "CertMgmt.log"), logForm.lblLogFile.Text)
                  Assert.Contains("CertMgmt - Started", logForm.txtLog.Text)
                  logForm.Close()
-                 Environment.CurrentDirectory = tool
-                 Try
-                     frm.ManagePropertiesFilesToolStripMenuItem.PerformClick()
-                     Assert.True(File.Exists(Path.Combine(tool, "ran.txt")))
-                 Finally
-                     Environment.CurrentDirectory = before
-                 End Try
+                 ' Tools, Manage Properties Files with the mouse: the real tool built beside the program opens,
+                 ' and its Close button takes a mouse click while the UI waits for it.
+                 Dim before = Xdo("search", "--name", "^&Close$").Split(CChar(vbLf))
+                 Dim opened, closed As Boolean
+                 Dim user = Tasks.Task.Run(Sub()
+                                               Dim menu = CType(frm.Invoke(Function() frm.MenuStrip1.PointToScreen(frm.ToolsMenu.Bounds.Location + New Size(10, 5))), Point)
+                                               Xdo("mousemove", menu.X, menu.Y, "click", "1")
+                                               Dim item As Point? = Nothing
+                                               Do Until item.HasValue
+                                                   Thread.Sleep(200)
+                                                   item = CType(frm.Invoke(Function() If(frm.ToolsMenu.DropDown.Visible, frm.ToolsMenu.DropDown.PointToScreen(frm.ManagePropertiesFilesToolStripMenuItem.Bounds.Location + New Size(20, 5)), CType(Nothing, Point?))), Point?)
+                                               Loop
+                                               Xdo("mousemove", item.Value.X, item.Value.Y, "click", "1")
+                                               Dim closeButton As String = Nothing
+                                               For i = 1 To 100
+                                                   Thread.Sleep(200)
+                                                   closeButton = Xdo("search", "--name", "^&Close$").Split(CChar(vbLf)).Except(before).FirstOrDefault()
+                                                   If closeButton IsNot Nothing Then Exit For
+                                               Next
+                                               opened = closeButton IsNot Nothing
+                                               If Not opened Then Return
+                                               Thread.Sleep(1000)
+                                               Xdo("mousemove", "--window", closeButton, "10", "10", "click", "1")
+                                               For i = 1 To 50
+                                                   Thread.Sleep(200)
+                                                   closed = Xdo("search", "--name", "^Manage Properties files$") = ""
+                                                   If closed Then Exit For
+                                               Next
+                                               If Not closed Then Process.Start("pkill", "-f CMPropertiesFile.exe").WaitForExit()
+                                           End Sub)
+                 Assert.Empty(Dialogs(Sub()
+                                          Do Until user.IsCompleted
+                                              Application.DoEvents()
+                                              Thread.Sleep(20)
+                                          Loop
+                                      End Sub))
+                 user.Wait()
+                 Assert.True(opened, "the properties tool did not open from the menu")
+                 Assert.True(closed, "the properties tool's Close button took no mouse click")
                  Assert.Contains("|ExampleSoft|Version ", Dialogs(AddressOf frm.AboutToolStripMenuItem.PerformClick, "OK").Last().Text)
                  frm.Close()
              End Sub)
-        Directory.Delete(tool, True)
     End Sub
 
     <Fact>

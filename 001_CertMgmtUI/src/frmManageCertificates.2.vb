@@ -145,7 +145,7 @@ Partial Public Class frmManageCertificates
     Sub subShowPropertiesFileApp()
         Dim proc As Process
         'Start a new process
-        Dim myProcess As New ProcessStartInfo("CMPropertiesFile.exe")
+        Dim myProcess As New ProcessStartInfo(IO.Path.Combine(My.Application.Info.DirectoryPath, "CMPropertiesFile.exe"))
         myProcess.RedirectStandardOutput = True
         myProcess.WindowStyle = ProcessWindowStyle.Normal
         ' UseShellExecute must be False for RedirectStandardOutput to be allowed.
