@@ -1091,6 +1091,7 @@ namespace clsCertificateClasses
 				//Create body
 				objMsg.IsBodyHtml = true;
 				objMsg.Body = strNewBody;
+				objMsg.BodyEncoding = Encoding.UTF8; //the framework encodes the body in lines short enough for mail
 
 				//Setup server, port overriding defaults
 				objClient.Host = dataTable.Rows[0]["fenteno_notify_Server"].ToString().Trim();
