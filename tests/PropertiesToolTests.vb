@@ -103,21 +103,7 @@ Public Class PropertiesToolTests
         form.txtJDBCUserID.Text = "certmgmt"
         form.txtJDBCPassword.Text = "certmgmt"
         form.txtJDBCRetypePassword.Text = "certmgmt"
-        File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>North_Java</CollectorName></CollectorInfo></SolroVik>")
-        form.subJDBCReadCollectorFile()
-        Assert.Equal("North_Java", form.txtCollectorName.Text)
         Assert.Equal("jdbc:mysql://localhost:3306/" & TestDb.Database, form.txtJDBCConnection.Text)
-        Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnJDBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
-        Assert.False(File.Exists(Path.Combine(TestDb.Folder, "CollectorName.dat")))
-
-        Dim reopened = NewForm()
-        reopened.subJDBCClearFields()
-        reopened.subJDBCReadPropertiesFile(jdbcFile)
-        Assert.Equal({"com.mysql.jdbc.Driver", "MySQL", "localhost", "3306", TestDb.Database, "certmgmt", "certmgmt", "North_Java"},
-                     {reopened.cmbJDBCDriver.Text, reopened.cmbJDBCDBType.Text, reopened.txtJDBCServer.Text, reopened.txtJDBCPort.Text,
-                      reopened.txtJDBCDatabase.Text, reopened.txtJDBCUserID.Text, reopened.txtJDBCPassword.Text, reopened.txtCollectorName.Text})
-        reopened.Close()
-
         ' The test shows a message only when connectiontest.jar fails.
         Assert.Empty(Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick))
         form.txtJDBCPassword.Text = "wrong"
@@ -125,6 +111,26 @@ Public Class PropertiesToolTests
         Dim failed As String = Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single
         Assert.StartsWith("There was an error executing java: Connection failed:", failed)
         Assert.Contains("Access denied", failed)
+        form.txtJDBCPassword.Text = "certmgmt"
+        form.txtJDBCRetypePassword.Text = "certmgmt"
+
+        form.txtJDBCPort.Text = "3307"
+        File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>North_Java</CollectorName></CollectorInfo></SolroVik>")
+        form.subJDBCReadCollectorFile()
+        Assert.Equal("North_Java", form.txtCollectorName.Text)
+        Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnJDBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
+        Assert.False(File.Exists(Path.Combine(TestDb.Folder, "CollectorName.dat")))
         form.Close()
+
+        Dim reopened = NewForm()
+        reopened.TabControl1.SelectedTab = reopened.TabPage2
+        reopened.subJDBCClearFields()
+        reopened.subJDBCReadPropertiesFile(jdbcFile)
+        Assert.Equal({"com.mysql.jdbc.Driver", "MySQL", "localhost", "3307", TestDb.Database, "jdbc:mysql://localhost:3307/" & TestDb.Database, "certmgmt", "certmgmt", "North_Java"},
+                     {reopened.cmbJDBCDriver.Text, reopened.cmbJDBCDBType.Text, reopened.txtJDBCServer.Text, reopened.txtJDBCPort.Text, reopened.txtJDBCDatabase.Text,
+                      reopened.txtJDBCConnection.Text, reopened.txtJDBCUserID.Text, reopened.txtJDBCPassword.Text, reopened.txtCollectorName.Text})
+        ' nothing listens on 3307: the connection test reports that port
+        Assert.Contains("port=3307", Dialogs(AddressOf reopened.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single)
+        reopened.Close()
     End Sub
 End Class

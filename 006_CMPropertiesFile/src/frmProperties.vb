@@ -168,11 +168,11 @@ Public Class frmProperties
                                     arrSplit_MySQL = childnode.InnerText.Trim.Split("/")
                                     arrSplit_MySQL2 = arrSplit_MySQL(2).Split(":") ' 0=server 1=port
                                     txtJDBCServer.Text = arrSplit_MySQL2.First
-                                    If arrSplit_MySQL2.Count > 1 Then
-                                        txtJDBCPort.Text = arrSplit_MySQL2(1).ToString
-                                    End If
                                     If arrSplit_MySQL.Count > 3 Then
                                         txtJDBCDatabase.Text = arrSplit_MySQL(3).Trim
+                                    End If
+                                    If arrSplit_MySQL2.Count > 1 Then
+                                        txtJDBCPort.Text = arrSplit_MySQL2(1).ToString
                                     End If
 
                                 Case "SQLSERVER"
@@ -185,8 +185,8 @@ Public Class frmProperties
                                     ' subCreateJDBCConnectionString writes it. With two parts, the
                                     ' second is databaseName.
                                     If arrSplit_MSSQL2.Count > 2 Then
-                                        txtJDBCPort.Text = arrSplit_MSSQL2(1).Split("=").Last
                                         txtJDBCDatabase.Text = arrSplit_MSSQL2(2).Split("=").Last
+                                        txtJDBCPort.Text = arrSplit_MSSQL2(1).Split("=").Last
                                     Else
                                         txtJDBCDatabase.Text = arrSplit_MSSQL2(1).Split("=").Last
                                     End If
@@ -199,10 +199,10 @@ Public Class frmProperties
                                     arrSplit_Oracle = childnode.InnerText.Trim.Split("/")
                                     arrSplit_Oracle2 = arrSplit_Oracle(2).Split(":")
                                     txtJDBCServer.Text = arrSplit_Oracle2.First
+                                    txtJDBCDatabase.Text = arrSplit_Oracle.Last
                                     If arrSplit_Oracle2.Count > 1 Then
                                         txtJDBCPort.Text = arrSplit_Oracle2(1).ToString
                                     End If
-                                    txtJDBCDatabase.Text = arrSplit_Oracle.Last
 
                             End Select
                         Case "DBTYPE"
