@@ -77,14 +77,9 @@ Public Class CollectorTests
     Public Sub UrlJobReadsEachPortOfARangeAndClearsRunNow()
         TestDb.Reset()
         MakeCertificate()
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
-        Dim servers = {Start("s_server -accept " & port & " -cert collector.pem -key collector.key -www"),
-                       Start("s_server -accept " & (port + 1) & " -cert collector.pem -key collector.key -www")}
+        Dim servers As New List(Of Process)
         Try
-            Threading.Thread.Sleep(1500)
+            Dim port As Integer = StartServers(servers)
             Dim nextRun As DateTime = Now.Date.AddDays(3)
             Dim job As Integer = AddJob("URL", "127.0.0.1", port & "-" & (port + 1), 1, nextRun, 7)
             Tick()
@@ -100,10 +95,55 @@ Public Class CollectorTests
             Assert.Equal(0, CInt(jobRow("smnswr_scan_RunNow")))
             Assert.Equal(nextRun, jobRow("smnswr_scan_NextRun"))
         Finally
-            For Each server In servers
-                server.Kill()
-            Next
+            StopServers(servers)
         End Try
+    End Sub
+
+    ''' <summary>Two TLS servers (openssl s_server) on consecutive free ports, both accepting connections; returns the first port.</summary>
+    Private Shared Function StartServers(servers As List(Of Process)) As Integer
+        For attempt = 1 To 10
+            Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            listener.Start()
+            Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            listener.Stop()
+            Try
+                Dim other As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port + 1)
+                other.Start()
+                other.Stop()
+            Catch ex As Net.Sockets.SocketException
+                Continue For
+            End Try
+            servers.AddRange({Start("s_server -accept " & port & " -cert collector.pem -key collector.key -www"),
+                              Start("s_server -accept " & (port + 1) & " -cert collector.pem -key collector.key -www")})
+            If Accepts(servers(0), port) AndAlso Accepts(servers(1), port + 1) Then Return port
+            StopServers(servers)
+        Next
+        Throw New InvalidOperationException("no two consecutive ports could be served")
+    End Function
+
+    ''' <summary>Waits up to ten seconds until server accepts a connection on port; False once it has ended.</summary>
+    Private Shared Function Accepts(server As Process, port As Integer) As Boolean
+        For i = 1 To 100
+            If server.HasExited Then Return False
+            Try
+                Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
+                    Return True
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Return False
+    End Function
+
+    Private Shared Sub StopServers(servers As List(Of Process))
+        For Each server In servers
+            Try
+                server.Kill()
+            Catch ex As InvalidOperationException ' already ended
+            End Try
+        Next
+        servers.Clear()
     End Sub
 
     <Fact>
