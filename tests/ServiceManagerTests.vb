@@ -11,7 +11,7 @@ Public Class ServiceManagerTests
     Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "svcmgr-" & Guid.NewGuid().ToString("N"))
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(root, True)
+        If Directory.Exists(root) Then Directory.Delete(root, True)
     End Sub
 
     ''' <summary>A fresh folder; each named file is a copy of a real assembly (a stand-in for the service exe).</summary>
@@ -33,8 +33,9 @@ Public Class ServiceManagerTests
     End Function
 
     <Fact>
-    Public Sub CollectorNameIsWrittenOnInstallAndReadByTheLibrary()
-        Dim dir As String = NewFolder("CertMgmtCollectorW.exe")
+    Public Sub CollectorNameIsWrittenOnInstallAndNamesTheInstalledService()
+        ' the collector folder: the test folder, which holds the built CertMgmtCollectorW.exe and what it needs
+        Dim dir As String = TestDb.Folder
         Dim file As String = Path.Combine(dir, "CollectorName.dat")
         Using form As New WCServiceManager.frmWCServiceManager
             Ctl(form, "txtServiceLocation").Text = dir
@@ -42,13 +43,17 @@ Public Class ServiceManagerTests
             Assert.Equal({"Determine Collector install status"}, Dialogs(Sub() Ctl(form, "txtAgentName").Text = " North ").Select(Function(d) d.Caption))
             Assert.Empty(Dialogs(AddressOf form.subInstallService))
             Assert.Equal("Service Installed!", Status(form))
-            Assert.Equal("North", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
+            ' as the installer does: the exe's RunInstaller class, created, names the service
+            Dim exe = Reflection.Assembly.LoadFrom(Path.Combine(dir, "CertMgmtCollectorW.exe"))
+            Dim installer = exe.GetTypes().Single(Function(t) t.IsDefined(GetType(ComponentModel.RunInstallerAttribute), False))
+            Assert.Equal("Certificate Management (North)", CType(Activator.CreateInstance(installer), Configuration.Install.Installer).Installers.OfType(Of ServiceProcess.ServiceInstaller).Single().ServiceName)
 
             ' no name: the element is left out and the collector keeps its default name
             Dialogs(Sub() Ctl(form, "txtAgentName").Text = "")
             form.subWriteAgentNameFile()
             Assert.Equal("WCollector1", New clsCertificateClasses.clsSecurity().fcnReadAgentName(file, logger))
         End Using
+        IO.File.Delete(file)
     End Sub
 
     <Fact>
