@@ -30,6 +30,17 @@ Public Module TestUi
         End Using
     End Function
 
+    ''' <summary>Runs check every 200 ms until it answers (not Nothing, not False), at most tries times; returns the last answer.</summary>
+    Public Function Poll(Of T)(check As Func(Of T), Optional tries As Integer = 100) As T
+        Dim answer As T
+        For i = 1 To tries
+            Thread.Sleep(200)
+            answer = check()
+            If answer IsNot Nothing AndAlso Not answer.Equals(False) Then Exit For
+        Next
+        Return answer
+    End Function
+
     Public Iterator Function Descendants(c As Control) As IEnumerable(Of Control)
         For Each child As Control In c.Controls
             Yield child

@@ -354,27 +354,14 @@ Public Class UiTests
                  Dim user = Tasks.Task.Run(Sub()
                                                Dim menu = CType(frm.Invoke(Function() frm.MenuStrip1.PointToScreen(frm.ToolsMenu.Bounds.Location + New Size(10, 5))), Point)
                                                Xdo("mousemove", menu.X, menu.Y, "click", "1")
-                                               Dim item As Point? = Nothing
-                                               Do Until item.HasValue
-                                                   Thread.Sleep(200)
-                                                   item = CType(frm.Invoke(Function() If(frm.ToolsMenu.DropDown.Visible, frm.ToolsMenu.DropDown.PointToScreen(frm.ManagePropertiesFilesToolStripMenuItem.Bounds.Location + New Size(20, 5)), CType(Nothing, Point?))), Point?)
-                                               Loop
+                                               Dim item = Poll(Function() CType(frm.Invoke(Function() If(frm.ToolsMenu.DropDown.Visible, frm.ToolsMenu.DropDown.PointToScreen(frm.ManagePropertiesFilesToolStripMenuItem.Bounds.Location + New Size(20, 5)), CType(Nothing, Point?))), Point?))
                                                Xdo("mousemove", item.Value.X, item.Value.Y, "click", "1")
-                                               Dim closeButton As String = Nothing
-                                               For i = 1 To 100
-                                                   Thread.Sleep(200)
-                                                   closeButton = Xdo("search", "--name", "^&Close$").Split(CChar(vbLf)).Except(before).FirstOrDefault()
-                                                   If closeButton IsNot Nothing Then Exit For
-                                               Next
+                                               Dim closeButton = Poll(Function() Xdo("search", "--name", "^&Close$").Split(CChar(vbLf)).Except(before).FirstOrDefault())
                                                opened = closeButton IsNot Nothing
                                                If Not opened Then Return
                                                Thread.Sleep(1000)
                                                Xdo("mousemove", "--window", closeButton, "10", "10", "click", "1")
-                                               For i = 1 To 50
-                                                   Thread.Sleep(200)
-                                                   closed = Xdo("search", "--name", "^Manage Properties files$") = ""
-                                                   If closed Then Exit For
-                                               Next
+                                               closed = Poll(Function() Xdo("search", "--name", "^Manage Properties files$") = "", 50)
                                                If Not closed Then Process.Start("pkill", "-f CMPropertiesFile.exe").WaitForExit()
                                            End Sub)
                  Assert.Empty(Dialogs(Sub()
