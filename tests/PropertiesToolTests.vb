@@ -60,27 +60,41 @@ Public Class PropertiesToolTests
         TestDb.Reset()
         File.Delete(odbcFile)
         Dim form = NewForm()
-        form.cmbODBCDrivers.SelectedItem = TestDb.Driver
+        ' Debian's own name for the MariaDB driver has no type word: the type is picked by hand
+        form.cmbODBCDrivers.SelectedItem = "MariaDB Unicode"
+        Assert.Equal("Unknown", form.cmbDBType.Text)
+        form.cmbDBType.SelectedItem = "MySQL"
         form.txtODBCDatabaseServer.Text = "localhost"
+        form.txtODBCPortOrSchema.Text = "3306"
         form.txtODBCDatabaseName.Text = TestDb.Database
         form.txtODBCUserID.Text = "certmgmt"
         form.txtODBCPassword.Text = "certmgmt"
         form.txtODBCRetypePassword.Text = "certmgmt"
         Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnODBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
+        form.Close()
 
-        Assert.DoesNotContain(">certmgmt</Password>", File.ReadAllText(odbcFile))
+        Dim saved As String = File.ReadAllText(odbcFile)
+        Assert.DoesNotContain(">certmgmt</Password>", saved)
         Dim sec As New clsCertificateClasses.clsSecurity
         Assert.True(sec.fcnReadPropertiesFile(odbcFile, logger))
-        Assert.Equal({TestDb.Connection, "certmgmt", "certmgmt", "MYSQL"}, {sec.strConnection, sec.strUserID, sec.strPassword, sec.strDBType})
+        Assert.Equal({TestDb.Connection.Replace(TestDb.Driver, "MariaDB Unicode"), "certmgmt", "certmgmt", "MYSQL"}, {sec.strConnection, sec.strUserID, sec.strPassword, sec.strDBType})
         Assert.Equal(ConnectionState.Open, sec.fcnOpenDBConnection(logger).State)
 
-        Assert.Equal({"Connection Succeeded!"}, Dialogs(AddressOf form.btnODBCTest.PerformClick).Select(Function(d) d.Text))
-        form.txtODBCPassword.Text = "wrong"
-        form.txtODBCRetypePassword.Text = "wrong"
-        Dim failed As String = Dialogs(AddressOf form.btnODBCTest.PerformClick).Select(Function(d) d.Text).Single
+        ' started again, the tool reads the file once (the runner's arguments would make Load read it
+        ' more often) and shows the type the file holds; Test saves it unchanged
+        File.Move(odbcFile, odbcFile & ".saved")
+        Dim reopened = NewForm()
+        File.Move(odbcFile & ".saved", odbcFile)
+        reopened.subODBCReadPropertiesFile(odbcFile)
+        Assert.Equal({"MariaDB Unicode", "MySQL"}, {reopened.cmbODBCDrivers.Text, reopened.cmbDBType.Text})
+        Assert.Equal({"Connection Succeeded!"}, Dialogs(AddressOf reopened.btnODBCTest.PerformClick).Select(Function(d) d.Text))
+        Assert.Equal(saved, File.ReadAllText(odbcFile))
+        reopened.txtODBCPassword.Text = "wrong"
+        reopened.txtODBCRetypePassword.Text = "wrong"
+        Dim failed As String = Dialogs(AddressOf reopened.btnODBCTest.PerformClick).Select(Function(d) d.Text).Single
         Assert.StartsWith("Connection failed! Error:", failed)
         Assert.Contains("Access denied", failed)
-        form.Close()
+        reopened.Close()
         TestDb.WriteProperties(odbcFile)
     End Sub
 
@@ -97,28 +111,19 @@ Public Class PropertiesToolTests
             form.txtJDBCDatabase.Text = "certdb"
             Assert.Equal({t(1), t(2)}, {form.cmbJDBCDBType.Text, form.txtJDBCConnection.Text})
         Next
+        ' in tab order: a port typed before the database name is kept
         form.cmbJDBCDriver.SelectedItem = "com.mysql.jdbc.Driver"
         form.txtJDBCServer.Text = "localhost"
+        form.txtJDBCPort.Text = "3307"
         form.txtJDBCDatabase.Text = TestDb.Database
         form.txtJDBCUserID.Text = "certmgmt"
         form.txtJDBCPassword.Text = "certmgmt"
         form.txtJDBCRetypePassword.Text = "certmgmt"
-        Assert.Equal("jdbc:mysql://localhost:3306/" & TestDb.Database, form.txtJDBCConnection.Text)
-        ' The test shows a message only when connectiontest.jar fails.
-        Assert.Empty(Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick))
-        form.txtJDBCPassword.Text = "wrong"
-        form.txtJDBCRetypePassword.Text = "wrong"
-        Dim failed As String = Dialogs(AddressOf form.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single
-        Assert.StartsWith("There was an error executing java: Connection failed:", failed)
-        Assert.Contains("Access denied", failed)
-        form.txtJDBCPassword.Text = "certmgmt"
-        form.txtJDBCRetypePassword.Text = "certmgmt"
-
-        form.txtJDBCPort.Text = "3307"
         File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>North_Java</CollectorName></CollectorInfo></SolroVik>")
         form.subJDBCReadCollectorFile()
         Assert.Equal("North_Java", form.txtCollectorName.Text)
         Assert.Equal({"Properties file saved!"}, Dialogs(AddressOf form.btnJDBCSavePropertiesfile.PerformClick).Select(Function(d) d.Text))
+        Assert.Contains("jdbc:mysql://localhost:3307/" & TestDb.Database & "<", File.ReadAllText(jdbcFile))
         Assert.False(File.Exists(Path.Combine(TestDb.Folder, "CollectorName.dat")))
         form.Close()
 
@@ -131,6 +136,14 @@ Public Class PropertiesToolTests
                       reopened.txtJDBCConnection.Text, reopened.txtJDBCUserID.Text, reopened.txtJDBCPassword.Text, reopened.txtCollectorName.Text})
         ' nothing listens on 3307: the connection test reports that port
         Assert.Contains("port=3307", Dialogs(AddressOf reopened.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single)
+        reopened.txtJDBCPort.Text = "3306"
+        ' The test shows a message only when connectiontest.jar fails.
+        Assert.Empty(Dialogs(AddressOf reopened.btnJDBCTestConnection.PerformClick))
+        reopened.txtJDBCPassword.Text = "wrong"
+        reopened.txtJDBCRetypePassword.Text = "wrong"
+        Dim failed As String = Dialogs(AddressOf reopened.btnJDBCTestConnection.PerformClick).Select(Function(d) d.Text).Single
+        Assert.StartsWith("There was an error executing java: Connection failed:", failed)
+        Assert.Contains("Access denied", failed)
         reopened.Close()
     End Sub
 End Class

@@ -35,6 +35,7 @@ Public Class frmProperties
         Dim strSplit As String
 
         Dim arrSplit2(), arrSplit3(), arrOracle() As String
+        Dim strDBType As String = ""
 
 
         Try
@@ -97,15 +98,19 @@ Public Class frmProperties
                                 End Select
 
                             Next
+                            ' The driver's handler set the type from the driver's name: the type
+                            ' read from the file is put back.
+                            If strDBType <> "" Then cmbDBType.Text = strDBType
                             ' Each field set above fires a TextChanged handler that rebuilds
                             ' txtODBCConnection, so the text from the file is restored last and is
                             ' shown exactly as saved.
                             txtODBCConnection.Text = childnode.InnerText.Trim
                         ' fcnWritePropertiesFile writes DBType before Connection, so the type and
-                        ' its handler run first. A driver found later in Connection may then
-                        ' replace the type through the driver handler.
+                        ' its handler run first. It is kept and set again once the driver in
+                        ' Connection has been read.
                         Case "DBTYPE"
-                            cmbDBType.Text = childnode.InnerText.Trim
+                            strDBType = childnode.InnerText.Trim
+                            cmbDBType.Text = strDBType
                         Case "USERID"
                             txtODBCUserID.Text = childnode.InnerText.Trim
                         Case "PASSWORD"
@@ -610,8 +615,8 @@ Public Class frmProperties
     End Sub
     ''' <summary>
     ''' The driver name sets the type, the label of the shared port/instance box, and that box's
-    ''' default. Each call resets txtJDBCPort, and the call runs on every driver, server or database
-    ''' edit.
+    ''' default. Each call resets txtJDBCPort, so it runs on a change of driver only; server,
+    ''' database and port edits rebuild the connection text alone.
     ''' </summary>
     Public Sub subCreateJDBCDatabaseConnection()
         'If Microsoft SQL Server:  Driver:  com.microsoft.sqlserver.jdbc.SQLServerDriver 
@@ -703,12 +708,12 @@ Public Class frmProperties
     End Sub
 
     Private Sub txtJDBCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtJDBCServer.TextChanged
-        subCreateJDBCDatabaseConnection()
+        subCreateJDBCConnectionString()
         subEnableDisableJDBCSaveButton()
     End Sub
 
     Private Sub txtJDBCDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtJDBCDatabase.TextChanged
-        subCreateJDBCDatabaseConnection()
+        subCreateJDBCConnectionString()
         subEnableDisableJDBCSaveButton()
     End Sub
     Private Sub btnJDBCReadPropertiesFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJDBCReadPropertiesFile.Click
