@@ -298,6 +298,8 @@ Public Class UiTests
                              "fenteno_notify_From = 'certs@example.com', fenteno_notify_Subject = 'Expiring', fenteno_notify_Body = 'Soon: <expiring certificates>', " &
                              "fenteno_notify_Frequency = 7, fenteno_notify_Start = 30", sink.Port)
                  ' subjects of full length: each owner's list is longer than a mail line may be
+                 ' an address with an apostrophe (the Owners form allows one) filters like any other
+                 TestDb.Exec("UPDATE fenteno_owner SET fenteno_owner_Email = ? WHERE fenteno_owner_GUID = 2", "o'neil@example.com")
                  TestDb.Exec("UPDATE fenteno_certificates SET fenteno_certs_Subject = CONCAT('CN=site', fenteno_certs_GUID, '.example.com, OU=Operations, O=Example Corporation, L=Springfield, C=US')")
                  frm.btnExpiringOnly.PerformClick()
                  frm.Close()
@@ -305,7 +307,7 @@ Public Class UiTests
         ' ending within 30 days (GUID 1-29), with an owner (not GUID mod 4 = 0): 22 certificates of 3 owners
         Assert.Equal(3, sink.Messages.Count)
         For Each owner In {1, 2, 3}
-            Dim mail = sink.Messages.Single(Function(m) m.StartsWith({"", "alice", "bob", "carol"}(owner) & "@example.com|"))
+            Dim mail = sink.Messages.Single(Function(m) m.StartsWith({"", "alice", "o'neil", "carol"}(owner) & "@example.com|"))
             Assert.Equal(Enumerable.Range(1, 29).Where(Function(n) n Mod 4 = owner).Select(Function(n) "CN=site" & n & ".example.com,"),
                          Text.RegularExpressions.Regex.Matches(mail, "CN=site\d+\.example\.com,").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value))
         Next

@@ -1208,7 +1208,7 @@ namespace clsCertificateClasses
 						if (reader["cview_owneremail"].ToString() != null)
 						{
 							strMailBody = "<table border=2><tr><th>Host</th><th>Path</th><th>Subject</th><th>Expiration Date</th></tr>";
-							foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"] + "'"))
+							foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"].ToString().Replace("'", "''") + "'"))
 							{
 								strMailBody = strMailBody + "<tr><td>" + readData["cview_hostname"] + "</td><td>" + readData["cview_certpath"] + "</td><td>" + readData["cview_subject"] + "</td><td>" + readData["cview_EndDate"] + "</td></tr>";
 								newCert = true;
@@ -1222,7 +1222,7 @@ namespace clsCertificateClasses
 								if (strResult == "Success")
 								{
 									Count = Count + 1;
-									foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"] + "'"))
+									foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"].ToString().Replace("'", "''") + "'"))
 									{   //Tag all notified records with a current notify date
 										readData["cview_NotifyDate"] = DateAndTime.Now;
 									}
