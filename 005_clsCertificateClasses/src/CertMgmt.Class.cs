@@ -1207,8 +1207,9 @@ namespace clsCertificateClasses
 						newCert = false;
 						if (reader["cview_owneremail"].ToString() != null)
 						{
+							string strOwnerFilter = "cview_owneremail='" + reader["cview_owneremail"].ToString().Replace("'", "''") + "'";
 							strMailBody = "<table border=2><tr><th>Host</th><th>Path</th><th>Subject</th><th>Expiration Date</th></tr>";
-							foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"].ToString().Replace("'", "''") + "'"))
+							foreach (DataRow readData in dataTable2.Select(strOwnerFilter))
 							{
 								strMailBody = strMailBody + "<tr><td>" + readData["cview_hostname"] + "</td><td>" + readData["cview_certpath"] + "</td><td>" + readData["cview_subject"] + "</td><td>" + readData["cview_EndDate"] + "</td></tr>";
 								newCert = true;
@@ -1222,7 +1223,7 @@ namespace clsCertificateClasses
 								if (strResult == "Success")
 								{
 									Count = Count + 1;
-									foreach (DataRow readData in dataTable2.Select("cview_owneremail='" + reader["cview_owneremail"].ToString().Replace("'", "''") + "'"))
+									foreach (DataRow readData in dataTable2.Select(strOwnerFilter))
 									{   //Tag all notified records with a current notify date
 										readData["cview_NotifyDate"] = DateAndTime.Now;
 									}
