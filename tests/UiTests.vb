@@ -297,9 +297,9 @@ Public Class UiTests
                  TestDb.Exec("UPDATE fenteno_notification SET fenteno_notify_Server = '127.0.0.1', fenteno_notify_Port = ?, fenteno_notify_Timeout = 30, " &
                              "fenteno_notify_From = 'certs@example.com', fenteno_notify_Subject = 'Expiring', fenteno_notify_Body = 'Soon: <expiring certificates>', " &
                              "fenteno_notify_Frequency = 7, fenteno_notify_Start = 30", sink.Port)
-                 ' subjects of full length: each owner's list is longer than a mail line may be
                  ' an address with an apostrophe (the Owners form allows one) filters like any other
                  TestDb.Exec("UPDATE fenteno_owner SET fenteno_owner_Email = ? WHERE fenteno_owner_GUID = 2", "o'neil@example.com")
+                 ' subjects of full length: each owner's list is longer than a mail line may be
                  TestDb.Exec("UPDATE fenteno_certificates SET fenteno_certs_Subject = CONCAT('CN=site', fenteno_certs_GUID, '.example.com, OU=Operations, O=Example Corporation, L=Springfield, C=US')")
                  frm.btnExpiringOnly.PerformClick()
                  frm.Close()
