@@ -124,7 +124,7 @@ Partial Public Class frmJCServiceManager
                             lblServiceStatus.Text = Service.Status.ToString()
                             If lblServiceStatus.Text = "Stopped" Then
                                 btnStartStop.Enabled = True
-                                btnUninstallService.Enabled = True
+                                btnUninstallService.Enabled = (lblServiceInstallStatus.Text = "Installed")
                                 btnStartStop.Text = "Start"
                             Else
                                 btnStartStop.Text = "Stop"
@@ -140,7 +140,7 @@ Partial Public Class frmJCServiceManager
                         lblServiceStatus.Text = Service.Status.ToString()
                         If lblServiceStatus.Text = "Stopped" Then
                             btnStartStop.Enabled = True
-                            btnUninstallService.Enabled = True
+                            btnUninstallService.Enabled = (lblServiceInstallStatus.Text = "Installed")
                             btnStartStop.Text = "Start"
                         Else
                             btnStartStop.Text = "Stop"
@@ -269,7 +269,9 @@ Partial Public Class frmJCServiceManager
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, 0, "Error Starting/Stopping the service")
+            Call subCheckIfServiceIsInstalled()
         End Try
     End Sub
 
