@@ -243,8 +243,8 @@ Public Class frmProperties
     End Sub
 
     ''' <summary>
-    ''' Recomputes Save and Test for the Windows tab. Every listed box must be non-empty. The retype
-    ''' box is not checked here; the password TextChanged handlers compare the two.
+    ''' Recomputes Save and Test for the Windows tab. Every listed box must be non-empty and the
+    ''' retype box must match the password; the password TextChanged handlers call this on a match.
     ''' </summary>
     Public Sub subEnableDisableSaveTestButtons()
 
@@ -256,7 +256,7 @@ Public Class frmProperties
                 ' optional. Every other type, including Unknown, requires it.
                 If cmbODBCDrivers.Text.Length > 0 And cmbDBType.Text.Length > 0 And txtODBCDatabaseServer.Text.Length > 0 And _
                     txtODBCDatabaseName.Text.Length > 0 And txtODBCConnection.Text.Length > 0 And txtODBCUserID.Text.Length > 0 And _
-                     txtODBCPassword.Text.Length > 0 Then
+                     txtODBCPassword.Text.Length > 0 And txtODBCPassword.Text = txtODBCRetypePassword.Text Then
                     btnODBCSavePropertiesfile.Enabled = True
                     btnODBCTest.Enabled = True
                 Else
@@ -266,7 +266,7 @@ Public Class frmProperties
             Case Else
                 If cmbODBCDrivers.Text.Length > 0 And cmbDBType.Text.Length > 0 And txtODBCDatabaseServer.Text.Length > 0 And
                     txtODBCPortOrSchema.Text.Length > 0 And txtODBCDatabaseName.Text.Length > 0 And txtODBCConnection.Text.Length > 0 And _
-                    txtODBCUserID.Text.Length > 0 And txtODBCPassword.Text.Length > 0 Then
+                    txtODBCUserID.Text.Length > 0 And txtODBCPassword.Text.Length > 0 And txtODBCPassword.Text = txtODBCRetypePassword.Text Then
                     btnODBCSavePropertiesfile.Enabled = True
                     btnODBCTest.Enabled = True
                 Else
@@ -868,8 +868,7 @@ Public Class frmProperties
         Else
             lblStatus.Text = "Passwords match!"
             txtODBCRetypePassword.BackColor = Color.LightGreen
-            btnODBCSavePropertiesfile.Enabled = True
-            btnODBCTest.Enabled = True
+            subEnableDisableSaveTestButtons()
         End If
     End Sub
 
@@ -883,8 +882,7 @@ Public Class frmProperties
         Else
             lblStatus.Text = "Passwords match!"
             txtODBCRetypePassword.BackColor = Color.LightGreen
-            btnODBCSavePropertiesfile.Enabled = True
-            btnODBCTest.Enabled = True
+            subEnableDisableSaveTestButtons()
         End If
     End Sub
 
@@ -977,6 +975,7 @@ Public Class frmProperties
                 cn.Close()
                 cn.Dispose()
             Catch ex As Exception
+                cn.Dispose()
                 MsgBox("Connection failed! Error: " + ex.Message, MsgBoxStyle.OkOnly, "Test Connection")
             End Try
         Else
