@@ -101,11 +101,12 @@ Public Class frmWCServiceManager
     End Sub
 
     Public Sub subWriteAgentNameFile()
+        Dim writer As Xml.XmlTextWriter = Nothing
 
         Try
 
             ' Make a new XmlTextWriter to create our document
-            Dim writer As New Xml.XmlTextWriter(txtServiceLocation.Text & "\CollectorName.dat", System.Text.Encoding.UTF8)
+            writer = New Xml.XmlTextWriter(txtServiceLocation.Text & "\CollectorName.dat", System.Text.Encoding.UTF8)
 
             ' Open the document and indent it properly
             writer.WriteStartDocument(True)
@@ -133,6 +134,7 @@ Public Class frmWCServiceManager
             ' Close the file
             writer.Close()
         Catch ex As Exception
+            If writer IsNot Nothing Then writer.Close()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error writing properties file: CollectorName.dat")
             logger.Error("Error writing properties file: " & txtServiceLocation.Text & "\CollectorName.dat" & ", " & ex.Message)
         End Try
