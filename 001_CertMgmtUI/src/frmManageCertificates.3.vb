@@ -38,6 +38,8 @@ Partial Public Class frmManageCertificates
                     cmdBuild = New System.data.Odbc.OdbcCommandBuilder(da)
                     Dim dt As New DataTable
                     da.Fill(dt)
+                    ' A failed write below puts its own text in the status bar.
+                    stsLabel.Text = "Update Complete"
                     If dt.Rows.Count > 0 Then
                         For Each dtrow As DataRow In dt.Rows
                             If bOwnerChanged = True Then
@@ -49,18 +51,20 @@ Partial Public Class frmManageCertificates
                         Next
                         Try
                             da.Update(dt)
+                            ' The grid shows the new values only once they are saved.
+                            For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
+                                If bOwnerChanged = True Then
+                                    grdrow.Cells("grdOwner").Value = cmbOwner.Text
+                                End If
+                                If bIgnoredChanged = True Then
+                                    grdrow.Cells("grdIgnored").Value = chkIgnored.Checked
+                                End If
+                            Next
                         Catch ex As Exception
                             logger.Error("Update failed: ", ex)
                             MsgBox("Update certificate failed: " & ex.Message, MsgBoxStyle.Critical, "Update certificate failed")
+                            stsLabel.Text = "Update failed"
                         End Try
-                        For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
-                            If bOwnerChanged = True Then
-                                grdrow.Cells("grdOwner").Value = cmbOwner.Text
-                            End If
-                            If bIgnoredChanged = True Then
-                                grdrow.Cells("grdIgnored").Value = chkIgnored.Checked
-                            End If
-                        Next
                     End If
                     dt.Dispose()
                     dt = Nothing
@@ -68,13 +72,13 @@ Partial Public Class frmManageCertificates
                     da = Nothing
                     cmdBuild.Dispose()
                     cmdBuild = Nothing
-                    stsLabel.Text = "Update Complete"
                 End If
                 clsCertInfo.subCloseDBConnection(connDB, logger)
             Else
                 MsgBox("Unable to connect to database", MsgBoxStyle.Critical, "Database connection failed")
             End If
         Catch ex As Exception
+            clsCertInfo.subCloseDBConnection(connDB, logger)
             logger.Error("Error updating certificate.", ex)
             MsgBox("Update certificate failed: " & ex.Message, MsgBoxStyle.Critical, "Update certificate failed")
         End Try
@@ -117,6 +121,8 @@ Partial Public Class frmManageCertificates
         cmdBuild = New System.data.Odbc.OdbcCommandBuilder(da)
         dt = New DataTable
         da.Fill(dt)
+        ' A failed write below puts its own text in the status bar.
+        stsLabel.Text = "Save Complete"
         If dt.Rows.Count > 0 Then
             For Each dtrow As DataRow In dt.Rows
                 Select Case strFieldToUpdate
@@ -128,20 +134,21 @@ Partial Public Class frmManageCertificates
             Next
             Try
                 da.Update(dt)
+                ' The grid shows the new values only once they are saved.
+                For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
+                    Select Case strFieldToUpdate
+                        Case "OwnerID"
+                            grdrow.Cells("grdOwner").Value = cmbOwner.Text
+                        Case "Ignore"
+                            grdrow.Cells("grdIgnored").Value = chkIgnored.Checked
+                    End Select
+                Next
             Catch ex As Exception
                 logger.Error("Update failed: ", ex)
                 MsgBox("Update certificate failed: " & ex.Message, MsgBoxStyle.Critical, "Update certificate failed")
+                stsLabel.Text = "Save failed"
             End Try
-            For Each grdrow As DataGridViewRow In grdAllCertificates.SelectedRows
-                Select Case strFieldToUpdate
-                    Case "OwnerID"
-                        grdrow.Cells("grdOwner").Value = cmbOwner.Text
-                    Case "Ignore"
-                        grdrow.Cells("grdIgnored").Value = chkIgnored.Checked
-                End Select
-            Next
         End If
-        stsLabel.Text = "Save Complete"
         dt.Dispose()
         dt = Nothing
         da.Dispose()

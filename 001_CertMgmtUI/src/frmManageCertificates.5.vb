@@ -43,14 +43,17 @@ Partial Public Class frmManageCertificates
                                 ' GUID identifies a single certificate, so only the first row is
                                 ' changed.
                                 dtCerts.Rows(0)("fenteno_certs_Ignore") = True
-                                grdAllCertificates.Rows(e.RowIndex).Cells("grdIgnored").Value = CheckState.Checked
-                                'Refresh the grid
-                                grdAllCertificates.Rows(e.RowIndex).SetValues()
                                 'Update the database
                                 Try
                                     db.Update(dtCerts)
+                                    ' The box is checked only after Update returns, so a failed
+                                    ' write leaves the grid showing the certificate as not ignored.
+                                    grdAllCertificates.Rows(e.RowIndex).Cells("grdIgnored").Value = CheckState.Checked
+                                    'Refresh the grid
+                                    grdAllCertificates.Rows(e.RowIndex).SetValues()
                                 Catch ex As Exception
                                     logger.Error(Me.Name & " - Data update failed - " & ex.Message)
+                                    MsgBox("Error setting ignore flag: " & ex.Message, MsgBoxStyle.Critical, "Error setting ignore flag")
                                 End Try
                             End If
                             ' The table, adapter and builder are released on every path through
@@ -65,6 +68,7 @@ Partial Public Class frmManageCertificates
                         clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
+                    clsCertInfo.subCloseDBConnection(connDB, logger)
                     logger.Error("Error setting ignored flag.", ex)
                     MsgBox("Error setting ignore flag: " & ex.Message, MsgBoxStyle.Critical, "Error setting ignore flag")
                 End Try
@@ -161,6 +165,7 @@ Partial Public Class frmManageCertificates
                         clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
+                    clsCertInfo.subCloseDBConnection(connDB, logger)
                     logger.Error("Error setting ignore flag.", ex)
                     MsgBox("Error changing ignored flag state: " & ex.Message, MsgBoxStyle.Critical, "Error setting ignored flag state")
                 End Try
@@ -253,6 +258,7 @@ Partial Public Class frmManageCertificates
                         clsCertInfo.subCloseDBConnection(connDB, logger)
                     End If 'Connection not nothing
                 Catch ex As Exception
+                    clsCertInfo.subCloseDBConnection(connDB, logger)
                     logger.Error("Error setting the ignore everywhere flag", ex)
                     MsgBox("Error setting certificate to ignored everywhere: " & ex.Message, MsgBoxStyle.Critical, "Ignore certificate failed")
                 End Try
@@ -317,6 +323,7 @@ Partial Public Class frmManageCertificates
                         End If 'If Connection is open
                     End If 'Connection not nothing
                 Catch ex As Exception
+                    clsCertInfo.subCloseDBConnection(connDB, logger)
                     logger.Error("Error removing ignore everywhere flag.", ex)
                     MsgBox("Error removing certificate ignored status: " & ex.Message, MsgBoxStyle.Critical, "Ignore certificate failed")
                 End Try
