@@ -15,16 +15,22 @@ Partial Public Class frmManageCertificates
             stsLabel.Text = "Saving Results..."
 
             'Write to file
-            FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output, OpenAccess.Write)
-            ' FileOpen in output mode replaces any existing file at the chosen path, so headers
-            ' then rows start a fresh file each time.
-            subSaveHeaders(Me.grdAllCertificates)
-            subSaveResults(Me.grdAllCertificates)
-            FileClose(1)
-
-            Me.Cursor = Cursors.Default
-
-            stsLabel.Text = "Results saved to " & SaveFileDialog1.FileName
+            ' A file that can't be opened or written is reported; the file and the cursor are
+            ' released either way.
+            Try
+                FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output, OpenAccess.Write)
+                ' FileOpen in output mode replaces any existing file at the chosen path, so headers
+                ' then rows start a fresh file each time.
+                subSaveHeaders(Me.grdAllCertificates)
+                subSaveResults(Me.grdAllCertificates)
+                stsLabel.Text = "Results saved to " & SaveFileDialog1.FileName
+            Catch ex As Exception
+                logger.Error("Error saving results.", ex)
+                MsgBox("Error saving results: " & ex.Message, MsgBoxStyle.Critical, "Save results failed")
+            Finally
+                FileClose(1)
+                Me.Cursor = Cursors.Default
+            End Try
         End If
 
     End Sub
@@ -40,27 +46,31 @@ Partial Public Class frmManageCertificates
             stsLabel.Text = "Saving Results..."
 
             'Write to file
-            FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output, OpenAccess.Write)
+            Try
+                FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output, OpenAccess.Write)
 
-            Dim i As Long
+                Dim i As Long
 
-            ' Each pass reloads the grid for page i before its rows are written, so the grid
-            ' always holds one page at a time. With lngTotalPages at zero or less, the loop never
-            ' runs and the file is left empty with no header row.
-            For i = 1 To lngTotalPages
-                Me.txtCurrentPage.Text = i
-                subGetNextPageOfCertificates("")
-                ' Headers are written only for the first page, so the file has one header row
-                ' followed by every page's rows.
-                If i = 1 Then subSaveHeaders(Me.grdAllCertificates)
-                subSaveResults(Me.grdAllCertificates)
-            Next
+                ' Each pass reloads the grid for page i before its rows are written, so the grid
+                ' always holds one page at a time. With lngTotalPages at zero or less, the loop never
+                ' runs and the file is left empty with no header row.
+                For i = 1 To lngTotalPages
+                    Me.txtCurrentPage.Text = i
+                    subGetNextPageOfCertificates("")
+                    ' Headers are written only for the first page, so the file has one header row
+                    ' followed by every page's rows.
+                    If i = 1 Then subSaveHeaders(Me.grdAllCertificates)
+                    subSaveResults(Me.grdAllCertificates)
+                Next
 
-            FileClose(1)
-
-            Me.Cursor = Cursors.Default
-
-            stsLabel.Text = "Results saved to " & SaveFileDialog1.FileName
+                stsLabel.Text = "Results saved to " & SaveFileDialog1.FileName
+            Catch ex As Exception
+                logger.Error("Error saving results.", ex)
+                MsgBox("Error saving results: " & ex.Message, MsgBoxStyle.Critical, "Save results failed")
+            Finally
+                FileClose(1)
+                Me.Cursor = Cursors.Default
+            End Try
         End If
 
     End Sub
@@ -72,10 +82,14 @@ Partial Public Class frmManageCertificates
 
     Private Sub btnTest_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Dim ipTest As IPAddress = Nothing
-        ' IPAddress.Parse accepts IPv4 or IPv6 text and throws on anything else, which is not
-        ' caught here. The message prefix is fixed, so IPv4 input is still shown in its IPv4 form.
-        ipTest = IPAddress.Parse(txtTest.Text)
-        MsgBox("IPv6:" & ipTest.ToString)
+        ' IPAddress.Parse accepts IPv4 or IPv6 text and throws on anything else, which is shown.
+        ' The message prefix is fixed, so IPv4 input is still shown in its IPv4 form.
+        Try
+            ipTest = IPAddress.Parse(txtTest.Text)
+            MsgBox("IPv6:" & ipTest.ToString)
+        Catch ex As FormatException
+            MsgBox(ex.Message)
+        End Try
 
     End Sub
 
