@@ -20,8 +20,8 @@ Partial Public Class frmManageCertificates
 		Dim rowCurrentCert As DataGridViewRow
 		Dim iCurrentRowNumber As Integer
 		Dim iStartRow As Integer
-		' Returns at once while a page is being written into the grid; the flag is set below and
-		' cleared once filling ends.
+		' Returns at once while a page is being loaded into the grid; the flag is set before the
+		' DoEvents below and cleared once filling ends.
 		If bLoading = True Then Exit Sub
 
 		'remove all rows since we are reading a new page
@@ -34,7 +34,9 @@ Partial Public Class frmManageCertificates
 		Next
 
 		' Lets the cleared grid repaint before the database call. Other queued events also run
-		' here, before bLoading is set.
+		' here, so bLoading is set first: a page button clicked meanwhile does not load a second
+		' page into the same grid.
+		bLoading = True
 		System.Windows.Forms.Application.DoEvents()
 
 		'Fill out record for this page
@@ -50,16 +52,13 @@ Partial Public Class frmManageCertificates
 		'GET NEXT PAGE OF VIEWABLE CERTIFICATE RECORDS FROM THE VIEW
 		datatblAllCerts = modCertMgmt.clsCertInfo.fcnPullPageFromDB(connDB, strSQLSelect, strSQLCertsQuery, strSQLOrderBy, logger, iStartRow, CInt(cmbRowsPerPage.Text))
 
-		' Nothing is read as a failed connection. The grid is left empty and bLoading is still
-		' False.
+		' Nothing is read as a failed connection. The grid is left empty and bLoading is cleared.
 		If IsNothing(datatblAllCerts) Then
+			bLoading = False
 			MsgBox("Unable to connect to database", MsgBoxStyle.OkOnly, "Problem connecting to database")
 			Exit Sub
 		End If
 
-		' Set only after a page has been fetched, so any return before this point leaves the flag
-		' clear.
-		bLoading = True
 		Dim rowCert As DataRow
 		Dim rowFENTENOCert As DataRow
 		Dim rowFENTENOCertToIgnore As DataRow
