@@ -158,6 +158,7 @@ Partial Public Class frmManageCertificates
             ' The load waits here until the properties tool closes, so the file can be read again
             ' straight after.
             proc.WaitForExit()
+            proc.Dispose()
         Catch ex As Exception
             ' A failure to start the tool is only reported. The caller's second read then decides
             ' whether the application continues.
