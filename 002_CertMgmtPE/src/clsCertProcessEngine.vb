@@ -623,7 +623,10 @@ Public Class clsCertProcessEngine
                                     dateStart = Now()
 
                                     logger.Debug("Connecting to certificates table")
-                                    sqlCert = New OdbcDataAdapter("Select fenteno_certs_OwnerID,fenteno_certs_HostID,fenteno_certs_Alias,fenteno_certs_AssociatedApps,fenteno_certs_Path,fenteno_certs_Issuer,fenteno_certs_IssuedBy,fenteno_certs_Subject,fenteno_certs_Algorithm,fenteno_certs_IssuedTo,fenteno_certs_SerialNumber,fenteno_certs_Version,fenteno_certs_NotBeforeDate,fenteno_certs_NotAfterDate,fenteno_certs_Ignore,fenteno_certs_Hash,fenteno_certs_LastNotifyDate,fenteno_certs_LastScanDate  from fenteno_certificates", connCert)
+                                    ' The select holds the key fenteno_certs_GUID, which filling the
+                                    ' key information needs; the INSERT built for it leaves that
+                                    ' AUTO_INCREMENT column to the database.
+                                    sqlCert = New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_HostID,fenteno_certs_Alias,fenteno_certs_AssociatedApps,fenteno_certs_Path,fenteno_certs_Issuer,fenteno_certs_IssuedBy,fenteno_certs_Subject,fenteno_certs_Algorithm,fenteno_certs_IssuedTo,fenteno_certs_SerialNumber,fenteno_certs_Version,fenteno_certs_NotBeforeDate,fenteno_certs_NotAfterDate,fenteno_certs_Ignore,fenteno_certs_Hash,fenteno_certs_LastNotifyDate,fenteno_certs_LastScanDate  from fenteno_certificates", connCert)
                                     ' lngHostGUID is a Long, so only a number is put into the SQL
                                     ' text.
                                     sqlUpdateCertsFromTemp = New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_HostID,fenteno_certs_Alias,fenteno_certs_AssociatedApps,fenteno_certs_Path,fenteno_certs_Issuer,fenteno_certs_IssuedBy,fenteno_certs_Subject,fenteno_certs_Algorithm,fenteno_certs_IssuedTo,fenteno_certs_SerialNumber,fenteno_certs_Version,fenteno_certs_NotBeforeDate,fenteno_certs_NotAfterDate,fenteno_certs_Ignore,fenteno_certs_Hash,fenteno_certs_LastNotifyDate,fenteno_certs_LastScanDate  from fenteno_certificates WHERE (fenteno_certs_HostID = " & lngHostGUID & ") order by fenteno_certs_HostID,fenteno_certs_Path", connCert)
