@@ -55,6 +55,21 @@ Public Class ProcessEngineTests
         Assert.Equal(0, TestDb.Query("Select * from fenteno_certificatestemp").Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub PerHostVariantUpdatesKnownBackslashPathsAndClosesItsConnections()
+        TestDb.Exec("INSERT INTO fenteno_host (fenteno_host_GUID,fenteno_host_Name) VALUES (1,'hostone')")
+        Dim connections = Function() TestDb.Query("Select * from information_schema.processlist where db='" & TestDb.Database & "'").Rows.Count
+        Dim before As Integer = connections()
+        Stage(1, "C:\keys\one.jks", "CN=a.test", New Date(2024, 5, 1))
+        engine.subProcessRecords_New()
+        Stage(1, "C:\keys\one.jks", "CN=a.test", New Date(2024, 6, 1)) ' known by now: updated, not added again
+        engine.subProcessRecords_New()
+        Dim rows As DataTable = Certs()
+        Assert.Equal(1, rows.Rows.Count)
+        Assert.Equal(New Date(2024, 6, 1), rows.Rows(0)("fenteno_certs_LastScanDate"))
+        Assert.Equal(before, connections())
+    End Sub
+
     ''' <summary>Runs one PE check on a single schedule row; returns the row afterwards.</summary>
     Private Function RunSchedule(nextRun As Date, runNow As Integer, frequency As Integer) As DataRow
         TestDb.Exec("DELETE FROM fenteno_scheduler")

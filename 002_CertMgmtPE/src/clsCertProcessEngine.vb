@@ -678,10 +678,12 @@ Public Class clsCertProcessEngine
 
                                             Select Case modCertMgmtPE.clsCertInfo.strDBType.ToUpper
                                                 Case "MYSQL"
-                                                    sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString.Replace("\", "\\")
+                                                    sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                                 Case Else
                                                     sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                             End Select
+                                            ' The DataTable filters below take backslashes as they
+                                            ' are; only single quotes are doubled.
                                             sPathParam = sPath.ToString.Replace("'", "''")
 
                                             logger.Debug("Checking if certificate exists in Add table")
@@ -801,6 +803,8 @@ Public Class clsCertProcessEngine
 
                                 End If
                             End If
+                            ' Each pass closes its connection here, and the next pass opens a new one.
+                            modCertMgmtPE.clsCertInfo.subCloseDBConnection(connCert, logger)
                         Loop While bAnotherScan
                     Next
                     tblHosts.Dispose()
