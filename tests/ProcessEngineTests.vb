@@ -46,13 +46,20 @@ Public Class ProcessEngineTests
         TestDb.Exec("INSERT INTO fenteno_ignorecertificates (fenteno_ignore_Hash) VALUES (?)", hash)
         Stage(1, "C:\keys\one.jks", "CN=a.test", second)
         Stage(2, "/etc/ssl/a.pem", "CN=a.test", second)
+        Stage(2, "/etc/ssl/c.pem", "CN=c.test", second)
         engine.subProcessRecords()
         rows = Certs()
-        Assert.Equal(3, rows.Rows.Count)
+        Assert.Equal(4, rows.Rows.Count)
         Assert.Equal(second, rows.Rows(0)("fenteno_certs_LastScanDate"))
         Assert.Equal(0, CInt(rows.Rows(0)("fenteno_certs_Ignore")))
         Assert.Equal({hash, "/etc/ssl/a.pem", "1"}, {rows.Rows(2)("fenteno_certs_Hash"), rows.Rows(2)("fenteno_certs_Path"), rows.Rows(2)("fenteno_certs_Ignore").ToString})
+        Assert.Equal("0", rows.Rows(3)("fenteno_certs_Ignore").ToString) ' a new certificate after the ignored one
         Assert.Equal(0, TestDb.Query("Select * from fenteno_certificatestemp").Rows.Count)
+
+        ' a batch whose insert the database refuses (a name longer than its column) is reported
+        Stage(1, "Root", "O=" & New String("x"c, 300), second)
+        engine.subProcessRecords()
+        Assert.Contains("Error adding active certificates", sec.strLogResults)
     End Sub
 
     <Fact>

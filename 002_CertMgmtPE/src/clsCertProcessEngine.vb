@@ -295,11 +295,11 @@ Public Class clsCertProcessEngine
         bAnotherScan = False
         Using connCert
             Try
-                ' The count is reset once per run and then summed over all batches. The completion
-                ' message and OnStop report this value.
+                ' The count and the error text are reset once per run and then gather over all
+                ' batches. The completion message and OnStop report the count.
                 lngCertificatesProcessed = 0
+                modCertMgmtPE.clsCertInfo.strLogResults = ""
                 Do
-                    modCertMgmtPE.clsCertInfo.strLogResults = ""
                     connCert = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connCert) Then
                         If connCert.State.ToString = "Open" Then
@@ -495,6 +495,8 @@ Public Class clsCertProcessEngine
                                                 logger.Error("Error adding new certificate to table.", ex)
                                             End Try
 
+                                            ' Dispose keeps the rows, so Reset empties them.
+                                            tblIgnoreCertDB.Reset()
                                             tblIgnoreCertDB.Dispose()
                                             sqlIgnoreCertDB.Dispose()
 
@@ -605,6 +607,7 @@ Public Class clsCertProcessEngine
             Using connTemp
                 Try
                     lngCertificatesProcessed = 0
+                    modCertMgmtPE.clsCertInfo.strLogResults = ""
                     tblHosts = modCertMgmtPE.clsCertInfo.fcnPullDataFromDB(connCert, "Select fenteno_host_GUID from fenteno_host", logger)
 
 
@@ -614,7 +617,6 @@ Public Class clsCertProcessEngine
                         ' The loop repeats for the same host while a fetch returned rows; the
                         ' delete after each pass is what lets it end.
                         Do
-                            modCertMgmtPE.clsCertInfo.strLogResults = ""
                             connCert = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
                             If Not IsNothing(connCert) Then
                                 If connCert.State.ToString = "Open" Then
@@ -743,6 +745,8 @@ Public Class clsCertProcessEngine
                                                         logger.Error("Error adding new certificate to table.", ex)
                                                     End Try
 
+                                                    ' Dispose keeps the rows, so Reset empties them.
+                                                    tblIgnoreCertDB.Reset()
                                                     tblIgnoreCertDB.Dispose()
                                                     sqlIgnoreCertDB.Dispose()
 
