@@ -149,7 +149,7 @@ Public Class clsCertProcessEngine
                                                         logger.Error("Error opening connection to database: " & connCerts.State.ToString)
                                                     End If
                                                 Else
-                                                    logger.Error("Error connecting to database for Check Schedule: " & connCerts.State.ToString)
+                                                    logger.Error("Error connecting to database for Check Schedule")
                                                 End If
                                                 modCertMgmtPE.clsCertInfo.subCloseDBConnection(connCerts, logger)
                                             Case "NF"
@@ -182,7 +182,7 @@ Public Class clsCertProcessEngine
                                                         logger.Error("Error opening connection to database: " & connCerts.State.ToString)
                                                     End If
                                                 Else
-                                                    logger.Error("Error connecting to database for Check Schedule: " & connCerts.State.ToString)
+                                                    logger.Error("Error connecting to database for Check Schedule")
                                                 End If
                                                 modCertMgmtPE.clsCertInfo.subCloseDBConnection(connCerts, logger)
                                         End Select
@@ -202,22 +202,17 @@ Public Class clsCertProcessEngine
                                         x = rowSched.Item("fenteno_schd_Frequency")
                                         x = x * 60 * 24
                                         Dim y As Integer = 1 'Number of iterations necessary to synchronize the running schedule with current time
-                                        ' When NextRun is up to one interval overdue, y stays 1
-                                        ' and NextRun moves one interval.
+                                        ' When NextRun is less than one interval overdue, y stays
+                                        ' 1 and NextRun moves one interval.
                                         If lngMinutesSinceLastSchedule >= x Then
-                                            ' Assigning the Double quotient to an Integer rounds
-                                            ' to the nearest whole number, with ties going to
-                                            ' even. With a 1 day frequency (x = 1440), 3000
-                                            ' minutes overdue gives 2.08, so y = 2 and NextRun
-                                            ' moves 2880 minutes. That still leaves it 120 minutes
-                                            ' behind now, so the next tick runs again and adds one
-                                            ' more day. With 3700 minutes overdue the quotient is
-                                            ' 2.57, so y = 3 and NextRun lands 620 minutes ahead.
-                                            ' A Frequency of 0 with a due NextRun makes this
-                                            ' division yield infinity or NaN, whose conversion
-                                            ' throws; the Catch around the row handling logs it
-                                            ' and the schedule row is not saved.
-                                            y = lngMinutesSinceLastSchedule / x
+                                            ' The whole intervals overdue plus one put NextRun
+                                            ' after now. With a 1 day frequency (x = 1440), 3000
+                                            ' minutes overdue gives y = 3 and NextRun lands 1320
+                                            ' minutes ahead; 3700 minutes gives y = 3 and 620
+                                            ' minutes ahead. A Frequency of 0 with a due NextRun
+                                            ' makes this division throw; the Catch around the row
+                                            ' handling logs it and the schedule row is not saved.
+                                            y = lngMinutesSinceLastSchedule \ x + 1
                                             If y = 0 Then
                                                 y = 1
                                             End If
@@ -257,7 +252,7 @@ Public Class clsCertProcessEngine
                         logger.Error("Error opening connection to database: " & connSched.State.ToString)
                     End If
                 Else
-                    logger.Error("Error connecting to database for Check Schedule: " & connSched.State.ToString)
+                    logger.Error("Error connecting to database for Check Schedule")
                 End If
 
             Catch ex As Exception
@@ -300,6 +295,7 @@ Public Class clsCertProcessEngine
                 lngCertificatesProcessed = 0
                 modCertMgmtPE.clsCertInfo.strLogResults = ""
                 Do
+                    bAnotherScan = False
                     connCert = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
                     If Not IsNothing(connCert) Then
                         If connCert.State.ToString = "Open" Then
@@ -575,6 +571,8 @@ Public Class clsCertProcessEngine
             Catch ex As Exception
                 logger.Error("Processing records failed", ex)
                 modCertMgmtPE.clsCertInfo.strLogResults += "Processing records failed: " & ex.Message
+            Finally
+                modCertMgmtPE.clsCertInfo.subCloseDBConnection(connCert, logger)
             End Try
         End Using
     End Sub
@@ -617,6 +615,7 @@ Public Class clsCertProcessEngine
                         ' The loop repeats for the same host while a fetch returned rows; the
                         ' delete after each pass is what lets it end.
                         Do
+                            bAnotherScan = False
                             connCert = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
                             If Not IsNothing(connCert) Then
                                 If connCert.State.ToString = "Open" Then
@@ -816,6 +815,8 @@ Public Class clsCertProcessEngine
                 Catch ex As Exception
                     logger.Error("Processing records failed", ex)
                     modCertMgmtPE.clsCertInfo.strLogResults += "Processing records failed: " & ex.Message
+                Finally
+                    modCertMgmtPE.clsCertInfo.subCloseDBConnection(connCert, logger)
                 End Try
             End Using
         End Using
@@ -828,7 +829,7 @@ Public Class clsCertProcessEngine
     Protected Overrides Sub OnStop()
         ' Add code here to perform any tear-down necessary to stop your service.
         MyBase.OnStop()
-        If Not IsNothing(iLogRecordPEGUID) Then
+        If iLogRecordPEGUID <> 0 Then
             If Not IsNothing(lngCertificatesProcessed) Then
 
                 ' Update Activity Log Record
@@ -840,7 +841,7 @@ Public Class clsCertProcessEngine
 
             End If
         End If
-        If Not IsNothing(iLogRecordNFGUID) Then
+        If iLogRecordNFGUID <> 0 Then
             modCertMgmtPE.clsCertInfo.subUpdateLogRecord(connSched, iLogRecordNFGUID, Now, "Cancelled", logger, "Incomplete")
         End If
 
@@ -910,7 +911,7 @@ Public Class clsCertProcessEngine
                     logger.Error("Error opening connection to database: " & connDeleteCerts.State.ToString)
                 End If
             Else
-                logger.Error("Error connecting to database for Check Schedule: " & connDeleteCerts.State.ToString)
+                logger.Error("Error connecting to database for Check Schedule")
             End If
         Catch ex As Exception
             logger.Error("Error connecting to server", ex)
@@ -970,7 +971,7 @@ Public Class clsCertProcessEngine
                     logger.Error("Error opening connection to database: " & connDB.State.ToString)
                 End If
             Else
-                logger.Error("Error connecting to database for Check Schedule: " & connDB.State.ToString)
+                logger.Error("Error connecting to database for Check Schedule")
             End If
         Catch ex As Exception
             logger.Error("Error updating temp certificates:", ex)
