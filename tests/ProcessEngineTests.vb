@@ -74,7 +74,7 @@ Public Class ProcessEngineTests
         Dim rows As DataTable = Certs()
         Assert.Equal(1, rows.Rows.Count)
         Assert.Equal(New Date(2024, 6, 1), rows.Rows(0)("fenteno_certs_LastScanDate"))
-        Assert.Equal(before, connections())
+        Assert.InRange(connections(), 0, before) ' connections that other tests left open may close meanwhile
     End Sub
 
     ''' <summary>Runs one PE check on a single schedule row; returns the row afterwards.</summary>
