@@ -110,6 +110,18 @@ Public Class AdminFormTests
                  o.txtOwnerPhoneNumber.Text = "555-0100"
                  o.btnAddUpdate.PerformClick()
                  Assert.Equal("555-0100", Scalar("SELECT fenteno_owner_Phone FROM fenteno_owner"))
+                 ' a rename to another owner's name is refused too; a save that fails keeps what was entered
+                 o.txtOwnerUserName.Text = "bob"
+                 o.txtOwnerEmailAddress.Text = "bob@example.com"
+                 o.btnAddUpdate.PerformClick()
+                 o.lstOwnerList.SelectedItem = "bob"
+                 o.txtOwnerUserName.Text = "alice"
+                 Assert.Equal("User already exists", Dialogs(AddressOf o.btnAddUpdate.PerformClick).Single().Caption)
+                 TestDb.Exec("DELETE FROM fenteno_owner WHERE fenteno_owner_Name = 'bob'")
+                 o.txtOwnerUserName.Text = "robert"
+                 Assert.Equal("Save failed", Dialogs(AddressOf o.btnAddUpdate.PerformClick).Single().Caption)
+                 Assert.Equal({"robert", "bob@example.com"}, {o.txtOwnerUserName.Text, o.txtOwnerEmailAddress.Text})
+                 Assert.Equal("alice", Scalar("SELECT GROUP_CONCAT(fenteno_owner_Name) FROM fenteno_owner"))
                  o.lstOwnerList.SelectedItem = "alice"
                  Assert.Equal("Delete selected Owner", Dialogs(AddressOf o.btnDelete.PerformClick, "Yes").Single().Caption)
                  Assert.Equal("0", Scalar("SELECT COUNT(*) FROM fenteno_owner"))
@@ -154,6 +166,10 @@ Public Class AdminFormTests
                               {n.txtSMTPServer.Text, n.txtSMTPPort.Text, n.txtAuthUsername.Text, n.txtAuthPassword.Text, n.txtEmailBody.Text, CStr(n.updownStartNotifying.Value), CStr(n.updownNFFrequency.Value)})
                  Assert.True(n.chkAuthRequired.Checked And Not n.chkSSLEnabled.Checked)
                  n.txtToAddressTest.Text = "alice@example.com"
+                 n.txtSMTPPort.Text = ""                             ' reported as a failed send
+                 Assert.Equal("Send Failed", Dialogs(AddressOf n.btnTestEmail.PerformClick).Single().Caption)
+                 Assert.Equal(Cursors.Default, n.Cursor)
+                 n.txtSMTPPort.Text = CStr(sink.Port)
                  Assert.Equal({("Test message sent!", "Send Email Successful")}, Dialogs(AddressOf n.btnTestEmail.PerformClick))
 
                  ' the notification engine's schedule (service NF)
@@ -184,6 +200,12 @@ Public Class AdminFormTests
                  Dim frm = Start()
                  Link(frm.lnklblScheduleProcessEngine)
                  Dim s = Global.CertMgmtUI.My.MyProject.Forms.frmScheduler
+                 ' a schedule the database refuses keeps the form open with it
+                 TestDb.Exec("ALTER TABLE fenteno_scheduler ADD CONSTRAINT refused CHECK (fenteno_schd_Frequency <> 9)")
+                 s.updownPEFrequency.Value = 9
+                 s.btnSavePEScheduler.PerformClick()
+                 TestDb.Exec("ALTER TABLE fenteno_scheduler DROP CONSTRAINT refused")
+                 Assert.Equal({"False", "Process Engine schedule save failed!", "9"}, {CStr(s.IsDisposed), s.stsLabel.Text, CStr(s.updownPEFrequency.Value)})
                  s.DateTimePicker1.Value = New Date(2030, 5, 6, 7, 8, 0)
                  s.updownPEFrequency.Value = 4
                  s.chkPEEnabled.Checked = True
@@ -298,9 +320,11 @@ Public Class AdminFormTests
                  job("Keystores", "vm3", "Java Keystore")
                  Assert.Equal({"vm3_Jav"}, Items(s.cmbAgents))
                  s.cmbAgents.SelectedIndex = 0
-                 s.txtHostPort.Text = "opt/java/cacerts"
-                 Raise(s.txtHostPort, "OnLostFocus", EventArgs.Empty)
-                 Assert.Equal("\opt\java\cacerts", s.txtHostPort.Text)
+                 For Each typed In {"opt/java/cacerts", "/opt/java/cacerts"}
+                     s.txtHostPort.Text = typed
+                     Raise(s.txtHostPort, "OnLostFocus", EventArgs.Empty)
+                     Assert.Equal("\opt\java\cacerts", s.txtHostPort.Text)
+                 Next
                  s.chkTrustedRootCAs.Checked = True
                  Assert.False(s.btnAddSingleCert.Enabled)
                  s.chkThirdPartyCAs.Checked = True
@@ -340,6 +364,12 @@ Public Class AdminFormTests
                  Assert.Equal("Delete selected Scan Host", Dialogs(AddressOf s.btnDelete.PerformClick, "Yes").Single().Caption)
                  Assert.Equal("Stores,Web,Keystores", Scalar("SELECT GROUP_CONCAT(agview_scanname ORDER BY agview_GUID) FROM agentscanlist_view"))
                  Assert.Equal(3, s.grdScanList.Rows.Count)
+                 ' a job deleted meanwhile is not saved, and what was entered stays
+                 click("Web", "colScanName")
+                 TestDb.Exec("DELETE FROM smnswr_scanlist WHERE smnswr_scan_Name = 'Web'")
+                 s.txtHostPort.Text = "8443"
+                 Assert.Equal("Save failed", Dialogs(AddressOf s.btnAddUpdate.PerformClick).Single().Caption)
+                 Assert.Equal({"Web", "8443"}, {s.txtHostName.Text, s.txtHostPort.Text})
                  s.Close()
                  frm.Close()
              End Sub)
@@ -352,6 +382,8 @@ Public Class AdminFormTests
                  Link(frm.lnklblManageKeystorePwds)
                  Dim p = Global.CertMgmtUI.My.MyProject.Forms.frmPasswords
                  Dim sec = TestDb.NewSecurity()
+                 Dim open = Function() CInt(Scalar("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB = DATABASE()"))
+                 Dim idle = open()
                  Dim stored = Function() TestDb.Query("SELECT smnswr_pwds_Passwords FROM smnswr_keystorepwds ORDER BY smnswr_pwds_GUID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
                  For Each pwd In {"changeit", "p@ss2"}
                      p.txtPassword.Text = pwd
@@ -375,6 +407,7 @@ Public Class AdminFormTests
                  Assert.Equal("Delete password", Dialogs(AddressOf p.btnDelete.PerformClick, "Yes").Single().Caption)
                  Assert.Equal({"p@ss2"}, stored().Select(Function(e) sec.fcnDecrypt(e, TestDb.logger)).ToArray())
                  Assert.Equal("Deleted!", p.stsLabel.Text)
+                 Assert.True(open() <= idle, "the saves and the delete close their connections")
                  p.Close()
                  frm.Close()
              End Sub)

@@ -41,6 +41,7 @@ Public Class frmAgents
 
         Me.grdCollectors.Rows.Clear()
         Dim lCount As Long
+        Dim connDB As Odbc.OdbcConnection = Nothing
         Try
             connDB = clsCertInfo.fcnOpenDBConnection(logger)
             If Not IsNothing(connDB) Then

@@ -94,7 +94,7 @@ Public Class frmHostAdmin
                                 End If
 
                                 'Cleanup
-                                tblCertCount.Dispose()
+                                If Not IsNothing(tblCertCount) Then tblCertCount.Dispose()
                             End If
                         Else
                             ' This appears only when the query returns Nothing. A host with no
@@ -118,8 +118,8 @@ Public Class frmHostAdmin
 
 
     Private Sub btnAddUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddUpdate.Click
-        'Add or update the host
-        Call subAddUpdateHost()
+        'Add or update the host; a failed save keeps the fields as entered
+        If Not fcnAddUpdateHost() Then Exit Sub
         'Clear the form and fill the listBox
         Call subClearFields()
 
@@ -137,7 +137,7 @@ Public Class frmHostAdmin
         Me.txtHostIPAddress.Clear()
         Me.txtHostIPv6Address.Clear()
         Me.lblTotalCertsOnHost.Text = "Total Certs=0"
-        ' An index of -1 means no owner, which subAddUpdateHost treats as leaving the owner unset.
+        ' An index of -1 means no owner, which fcnAddUpdateHost treats as leaving the owner unset.
         Me.cmbOwners.SelectedIndex = -1
     End Sub
 
@@ -166,7 +166,7 @@ Public Class frmHostAdmin
 
         'Set addUpdate button to "Update" if hostID>0
         If (Me.txtHostID.Text.Length > 0) Then
-            ' The caption doubles as the mode flag that subAddUpdateHost and the hover text read
+            ' The caption doubles as the mode flag that fcnAddUpdateHost and the hover text read
             ' back.
             btnAddUpdate.Text = "Update"
         Else
@@ -174,8 +174,9 @@ Public Class frmHostAdmin
         End If
     End Sub
 
-    Public Sub subAddUpdateHost()
+    Public Function fcnAddUpdateHost() As Boolean
         'Need to add or update the host
+        Dim connDB As Odbc.OdbcConnection = Nothing
         Dim m_dataTable, m_dataTable_modified As DataTable
         m_dataTable = New DataTable
         m_dataTable_modified = New DataTable
@@ -209,7 +210,7 @@ Public Class frmHostAdmin
                         m_sqlDa.Fill(m_dataTable)
 
                         ' If no row matches the ID, for example because the host was deleted
-                        ' meanwhile, this throws and the outer Catch logs it without saving.
+                        ' meanwhile, this throws and the outer Catch logs and shows it without saving.
                         dr = m_dataTable.Rows.Item(0)
                     Else
                         'New row
@@ -247,7 +248,7 @@ Public Class frmHostAdmin
                     Try
                         'Update the datatable and database
                         m_sqlDa.Update(m_dataTable)
-                        ' The caption still reflects the mode here because subAddUpdateHost runs
+                        ' The caption still reflects the mode here because fcnAddUpdateHost runs
                         ' before btnAddUpdate_Click clears the fields, and clearing txtHostID
                         ' flips the caption back to "Add".
                         If btnAddUpdate.Text = "Add" Then
@@ -255,6 +256,7 @@ Public Class frmHostAdmin
                         Else
                             stsLabel.Text = "Host updated"
                         End If
+                        fcnAddUpdateHost = True
                     Catch ex As Exception
                         ' Save errors are shown to the user but not logged, and the status text is
                         ' left unchanged.
@@ -275,6 +277,7 @@ Public Class frmHostAdmin
             ' This also catches a missing row at Rows(0), in which case the disposal steps above
             ' are skipped.
             logger.Error("Error setting host information.", ex)
+            MsgBox("The host was not saved: " & ex.Message, MsgBoxStyle.Exclamation, "Save failed")
         Finally
             If Not (IsNothing(connDB)) Then
                 clsCertInfo.subCloseDBConnection(connDB, logger)
@@ -284,7 +287,7 @@ Public Class frmHostAdmin
 
         Cursor.Current = Cursors.Default
 
-    End Sub
+    End Function
 
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         Call subClearFields()

@@ -8,8 +8,9 @@ Imports System.Net
 ''' </summary>
 Public Class frmHostScanList
 	''' <summary>
-	''' Shared by all handlers. Each one opens its own connection here and closes it in its Finally
-	''' block, so none stays open between events.
+	''' Shared by the delete, toggle and edit handlers. Each one opens its own connection here and
+	''' closes it in its Finally block. The save and the list reload keep theirs in a local, so a
+	''' handler run meanwhile cannot replace it.
 	''' </summary>
 	Dim connDB As OdbcConnection = Nothing
 	Private Sub frmHostScanList_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -49,8 +50,8 @@ Public Class frmHostScanList
 		Me.Close()
 	End Sub
 	Private Sub btnAddUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnAddUpdate.Click
-		'Add/Update Host in smnswr_scanlist table
-		Call subAddUpdateHost()
+		'Add/Update Host in smnswr_scanlist table; a failed save keeps the fields as entered
+		If Not fcnAddUpdateHost() Then Exit Sub
 		' Clearing empties txtHostID, and its TextChanged handler switches the button back to
 		' "Add".
 		Call subClearFields()
@@ -79,7 +80,8 @@ Public Class frmHostScanList
 		Me.datetimeNextRun.Value = Now.ToShortDateString & " " & Now.ToShortTimeString
 		Me.txtHostName.Focus()
 	End Sub
-	Sub subAddUpdateHost()
+	Function fcnAddUpdateHost() As Boolean
+		Dim connDB As OdbcConnection = Nothing
 		Dim dbCmd As OdbcCommandBuilder
 		Dim dbAdapter As OdbcDataAdapter
 		Dim drNewRow As DataRow
@@ -98,7 +100,7 @@ Public Class frmHostScanList
 					Application.DoEvents()
 					' A non-empty ID means update. Only that GUID's row is fetched, so the command
 					' builder generates an UPDATE for it. If the job no longer exists, Rows(0)
-					' throws, the outer Catch logs it and nothing is saved.
+					' throws, the outer Catch logs and shows it and nothing is saved.
 					If txtHostID.Text.Length > 0 Then
 						dbAdapter = New OdbcDataAdapter("Select smnswr_scan_GUID,smnswr_scan_Name,smnswr_scan_IPAddress,smnswr_scan_Path,smnswr_scan_Port,smnswr_scan_Type,smnswr_scan_Enabled,smnswr_scan_TrustedRootCA_JKS,smnswr_scan_TrustedPubs_P12,smnswr_scan_IntermediateCA_KDB,smnswr_scan_ThirdPartyCA_Cert,smnswr_scan_SingleCerts,smnswr_scan_PersonalCerts,smnswr_scan_NextRun,smnswr_scan_RunNow,smnswr_scan_Frequency,smnswr_scan_OwnerID,smnswr_scan_AgentID from smnswr_scanlist " + "where smnswr_scan_GUID=?", connDB)
 						dbAdapter.SelectCommand.Parameters.AddWithValue("@GUID", txtHostID.Text)
@@ -191,6 +193,7 @@ Public Class frmHostScanList
 						Else
 							Me.stsLabel.Text = "Add complete"
 						End If
+						fcnAddUpdateHost = True
 					Catch ex As Exception
 						MsgBox(ex.Message)
 					End Try
@@ -206,13 +209,14 @@ Public Class frmHostScanList
 			End If
 		Catch ex As Exception
 			logger.Error("Error setting host information.", ex)
+			MsgBox("The scan job was not saved: " & ex.Message, MsgBoxStyle.Exclamation, "Save failed")
 		Finally
 			If Not IsNothing(connDB) Then
 				Call clsCertInfo.subCloseDBConnection(connDB, logger)
 			End If
 		End Try
 		Cursor.Current = Cursors.Default
-	End Sub
+	End Function
 	Private Sub btnClear_Click(sender As System.Object, e As System.EventArgs) Handles btnClear.Click
 		Call subClearFields()
 		Me.grdScanList.ClearSelection()
@@ -532,6 +536,7 @@ Public Class frmHostScanList
 
 		'reset fields
 		txtHostName.Focus()
+		Dim connDB As OdbcConnection = Nothing
 		Try
 			connDB = clsCertInfo.fcnOpenDBConnection(logger)
 			If Not IsNothing(connDB) Then
@@ -581,8 +586,8 @@ Public Class frmHostScanList
 		'replace / with \ for java paths
 		If Me.cmbHostType.Text = "Java Keystore" Then
 			' Java paths get a leading backslash and backslash separators, e.g. "opt/java/cacerts"
-			' becomes "\opt\java\cacerts".
-			If Me.txtHostPort.Text.Length > 0 And Not Me.txtHostPort.Text.StartsWith("\") Then
+			' and "/opt/java/cacerts" become "\opt\java\cacerts".
+			If Me.txtHostPort.Text.Length > 0 And Not Me.txtHostPort.Text.StartsWith("\") And Not Me.txtHostPort.Text.StartsWith("/") Then
 				Me.txtHostPort.Text = "\" & Me.txtHostPort.Text
 			End If
 			Me.txtHostPort.Text = Me.txtHostPort.Text.ToString.Replace("/", "\")

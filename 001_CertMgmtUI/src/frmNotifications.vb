@@ -120,28 +120,30 @@ Public Class frmNotifications
             ' btnCertsPlaceholder_Click inserts. A body without it is sent without the sample
             ' table.
             strTestBody = strEmailBody.Replace("<expiring certificates>", strExpiringCerts)
-            With objEMailMessage
-                .From = New System.Net.Mail.MailAddress(Me.txtFromAddress.Text.Trim)
-                .To.Add(Me.txtToAddressTest.Text.Trim)
-                .Subject = Me.txtEmailSubject.Text.Trim
-                .IsBodyHtml = True
-                .Body = strTestBody
-            End With
-            objSMTPCLient.Host = Me.txtSMTPServer.Text.Trim
-            objSMTPCLient.Port = CInt(Me.txtSMTPPort.Text.Trim)
-            If chkSSLEnabled.Checked = True Then
-                objSMTPCLient.EnableSsl = True
-            Else
-                objSMTPCLient.EnableSsl = False
-            End If
-            'set authentication credentials
-            If Me.chkAuthRequired.Checked = True Then
-                objSMTPCLient.Credentials = New System.Net.NetworkCredential(Me.txtAuthUsername.Text, Me.txtAuthPassword.Text)
-            End If
-            ' SmtpClient.Timeout is in milliseconds, so the seconds entered are multiplied by
-            ' 1000; 30 becomes 30000. Above 2147483 seconds the result no longer fits an Integer.
-            objSMTPCLient.Timeout = CDbl(Me.txtTimeout.Text) * 1000
+            ' The address, port and timeout conversions below throw on an empty or invalid entry, which
+            ' the Catch reports like a failed send.
             Try
+                With objEMailMessage
+                    .From = New System.Net.Mail.MailAddress(Me.txtFromAddress.Text.Trim)
+                    .To.Add(Me.txtToAddressTest.Text.Trim)
+                    .Subject = Me.txtEmailSubject.Text.Trim
+                    .IsBodyHtml = True
+                    .Body = strTestBody
+                End With
+                objSMTPCLient.Host = Me.txtSMTPServer.Text.Trim
+                objSMTPCLient.Port = CInt(Me.txtSMTPPort.Text.Trim)
+                If chkSSLEnabled.Checked = True Then
+                    objSMTPCLient.EnableSsl = True
+                Else
+                    objSMTPCLient.EnableSsl = False
+                End If
+                'set authentication credentials
+                If Me.chkAuthRequired.Checked = True Then
+                    objSMTPCLient.Credentials = New System.Net.NetworkCredential(Me.txtAuthUsername.Text, Me.txtAuthPassword.Text)
+                End If
+                ' SmtpClient.Timeout is in milliseconds, so the seconds entered are multiplied by
+                ' 1000; 30 becomes 30000. Above 2147483 seconds the result no longer fits an Integer.
+                objSMTPCLient.Timeout = CDbl(Me.txtTimeout.Text) * 1000
                 objSMTPCLient.Send(objEMailMessage)
                 MsgBox("Test message sent!", MsgBoxStyle.OkOnly, "Send Email Successful")
             Catch x As SmtpException
@@ -150,6 +152,8 @@ Public Class frmNotifications
                 MsgBox("Send failed! " & z.Message, MsgBoxStyle.OkOnly, "Send Failed")
             End Try
         End If
+        objEMailMessage.Dispose()
+        objSMTPCLient.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -609,6 +613,8 @@ Public Class frmNotifications
         rgn.Xor(sideRect)
         solidBrush = New System.Drawing.SolidBrush(Me.BackColor)
         e.Graphics.FillRegion(solidBrush, rgn)
+        solidBrush.Dispose()
+        rgn.Dispose()
 
 
     End Sub

@@ -1,12 +1,12 @@
 Option Explicit On
 ''' <summary>
-''' Admin screen for certificate owners. Each database action opens the shared connection, uses it
-''' and closes it again before returning.
+''' Admin screen for certificate owners. Each database action opens a connection, uses it and
+''' closes it again before returning.
 ''' </summary>
 Public Class frmOwnerAdmin
     ''' <summary>
-    ''' Reused by the add, delete and selection handlers; it is opened and closed inside each one
-    ''' and never stays open between them.
+    ''' Reused by the delete and selection handlers; it is opened and closed inside each one and
+    ''' never stays open between them. The save keeps its own, as its DoEvents may run them.
     ''' </summary>
     Dim connDB As Data.Odbc.OdbcConnection = Nothing
 
@@ -56,7 +56,8 @@ Public Class frmOwnerAdmin
     ''' Add or update the owner into the database
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub subAddUpdateOwner()
+    Public Function fcnAddUpdateOwner() As Boolean
+        Dim connDB As Data.Odbc.OdbcConnection = Nothing
         Dim dtConfig As New DataTable
         Dim dtaConfig As New Data.Odbc.OdbcDataAdapter
         Dim cbConfig As Data.Odbc.OdbcCommandBuilder = Nothing
@@ -64,13 +65,13 @@ Public Class frmOwnerAdmin
         Dim strSQL As String = ""
         Cursor.Current = Cursors.WaitCursor
 
-        ' An empty ID means a new owner, so the user name is checked against the names currently
-        ' in the list. Updates skip this check.
-        If txtOwnerID.Text.Length = 0 Then
+        ' A new owner, or an owner renamed from the name selected in the list, is checked against
+        ' the names currently in the list.
+        If txtOwnerID.Text.Length = 0 Or txtOwnerUserName.Text <> lstOwnerList.Text Then
             For intIndex As Integer = 0 To lstOwnerList.Items.Count - 1
                 If lstOwnerList.Items(intIndex).ToString = txtOwnerUserName.Text Then
                     MsgBox("That username already exists,please choose another username!", vbExclamation, "User already exists")
-                    Exit Sub
+                    Exit Function
                 End If
             Next
         End If
@@ -92,8 +93,8 @@ Public Class frmOwnerAdmin
                         ' select, which is why the GUID key column must stay in the column list.
                         cbConfig = New Data.Odbc.OdbcCommandBuilder(dtaConfig)
                         dtaConfig.Fill(dtConfig)
-                        ' If no row has this GUID, Rows(0) throws; the outer Catch logs it and
-                        ' nothing is saved.
+                        ' If no row has this GUID, Rows(0) throws; the outer Catch logs and shows
+                        ' it and nothing is saved.
                         drConfig = dtConfig.Rows(0)
                     Else
                         'Add owner to database
@@ -120,9 +121,10 @@ Public Class frmOwnerAdmin
                         End If
 
                         ' A failed save is shown to the user but not logged. Other errors reach
-                        ' the outer Catch and are only logged.
+                        ' the outer Catch, which logs and shows them.
                         Try
                             dtaConfig.Update(dtConfig)
+                            fcnAddUpdateOwner = True
                         Catch ex As Exception
                             MsgBox(ex.Message)
                         End Try
@@ -139,17 +141,18 @@ Public Class frmOwnerAdmin
             End If
         Catch ex As Exception
             logger.Error("Error setting owner information.", ex)
+            MsgBox("The owner was not saved: " & ex.Message, vbExclamation, "Save failed")
         Finally
             ' Runs on every path once a connection object exists, including after errors.
             If Not IsNothing(connDB) Then clsCertInfo.subCloseDBConnection(connDB, logger)
         End Try
         Cursor.Current = Cursors.Default
-    End Sub
+    End Function
 
     Private Sub btnAddUpdate_Click(sender As Object, e As EventArgs) Handles btnAddUpdate.Click
-        ' The fields are cleared and the list reloaded even when the save was refused as a
-        ' duplicate or failed.
-        subAddUpdateOwner()
+        ' The fields are cleared and the list reloaded only once the owner is saved; a save
+        ' refused as a duplicate or failed keeps what was entered.
+        If Not fcnAddUpdateOwner() Then Exit Sub
         subClearFields()
         subGetAllOwners(lstOwnerList, False)
     End Sub

@@ -14,8 +14,8 @@ Public Class frmPasswords
     ''' </summary>
     Public bLoading As Boolean = False
     ''' <summary>
-    ''' Shared by every handler. subGetKeystorePasswords reassigns and closes it, so a caller must
-    ''' finish its own database work before calling it.
+    ''' Used by the add and delete handlers, each of which opens it and closes it in its Finally.
+    ''' subGetKeystorePasswords uses a connection of its own, so a reload inside them leaves it alone.
     ''' </summary>
     Dim connDB As OdbcConnection = Nothing
 
@@ -98,6 +98,7 @@ Public Class frmPasswords
         ' Cleared first, so if the database cannot be opened the grid stays empty rather than
         ' stale.
         grdKeystorePasswords.Rows.Clear()
+        Dim connDB As OdbcConnection = Nothing
         Try
             connDB = clsCertInfo.fcnOpenDBConnection(logger)
             If Not IsNothing(connDB) Then

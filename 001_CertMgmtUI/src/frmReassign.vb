@@ -121,12 +121,12 @@ Public Class frmReassign
         subGetScanJobs()
         subGetCollectors()
 
-        ' The placeholder row is added when either list is empty, and the grid is disabled so it
-        ' can never be selected.
+        ' The grid is disabled when either list is empty, so nothing can be selected; the
+        ' placeholder row is added only when no other collector is listed.
         If grdCollectors.Rows.Count > 0 And grdScanJobs.Rows.Count > 0 Then
             grdCollectors.Enabled = True
         Else
-            grdCollectors.Rows.Add("", "No Collectors available")
+            If grdCollectors.Rows.Count = 0 Then grdCollectors.Rows.Add("", "No Collectors available")
             grdCollectors.ClearSelection()
             ' With the grid disabled and nothing selected, SelectedRows stays 0, so the
             ' placeholder row cannot enable the reassign button.
@@ -229,6 +229,7 @@ Public Class frmReassign
             End If
         Catch ex As Exception
             logger.Error("Error retrieving Scan Jobs.", ex)
+            MsgBox("Scan Jobs were not reassigned: " & ex.Message, MsgBoxStyle.Exclamation, "Reassign Scan Jobs")
         Finally
             If Not IsNothing(odbc_conn) Then
                 clsCertInfo.subCloseDBConnection(odbc_conn, logger)

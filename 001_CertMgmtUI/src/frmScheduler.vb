@@ -41,10 +41,12 @@ Public Class frmScheduler
                     PESchedRow.Item("fenteno_schd_Frequency") = updownPEFrequency.Value
                     PESchedRow.Item("fenteno_schd_Enabled") = chkPEEnabled.Checked
                 End If
-                ' An Update failure is logged and shown here, so the form still reaches Me.Close.
+                ' An Update failure is logged and shown here, and the form stays open with the
+                ' settings entered; it closes only once they are saved.
                 Try
                     PESchedAdptr.Update(PESchedTbl)
                     stsLabel.Text = "Process Engine schedule saved!"
+                    Me.Close()
                 Catch ex As Exception
                     logger.Error("Process engine save failed: ", ex)
                     stsLabel.Text = "Process Engine schedule save failed!"
@@ -56,8 +58,6 @@ Public Class frmScheduler
                 PESchedCmdBldr.Dispose()
                 PESchedCmdBldr = Nothing
             End If      'open connection and check response
-            ' Also reached when the connection did not open, with nothing saved.
-            Me.Close()
         Catch ex As Exception
             logger.Error("Error saving Process Engine schedule.", ex)
         Finally
