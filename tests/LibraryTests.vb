@@ -58,5 +58,23 @@ Public Class LibraryTests
         Next
         Dim page As DataTable = sec.fcnPullPageFromDB(Nothing, "Select fenteno_owner_Name", " from fenteno_owner", " order by fenteno_owner_Name", logger, 2, 2)
         Assert.Equal({"owner3", "owner4"}, page.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
+        ' no maximum given: every record
+        Assert.Equal(5, sec.fcnPullPageFromDB(Nothing, "Select fenteno_owner_Name", " from fenteno_owner", " order by fenteno_owner_Name", logger).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub HostRowsKeepNamesWithoutSlashSuffixOneRowPerHostAndConnectionsClosed()
+        TestDb.Reset()
+        Dim openConnections = Function() CInt(TestDb.Query("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB='" & TestDb.Database & "'").Rows(0)(0))
+        Dim unresolved = Function(name As String) New clsCertificateClasses.clsSecurity.structHostInfo With {.structAlias = name, .structIPAddress = "", .structIPv6Address = ""}
+        Dim before As Integer = openConnections()
+        ' as the collector records a host, then looks up its ID
+        sec.subUpdateHostInformation(Nothing, unresolved("web01/app"), logger)
+        Dim id As String = sec.fcnGetHostID(Nothing, "web01/app", logger)
+        Assert.Equal(id, sec.fcnGetHostID(Nothing, "web01/app", logger))
+        sec.subUpdateHostInformation(Nothing, unresolved("web02"), logger)
+        Assert.Equal(id, CStr(TestDb.Query("SELECT fenteno_host_GUID FROM fenteno_host WHERE fenteno_host_Name='web01'").Rows(0)(0)))
+        Assert.Equal(2, TestDb.Query("SELECT * FROM fenteno_host").Rows.Count)
+        Assert.Equal(before, openConnections())
     End Sub
 End Class

@@ -244,6 +244,7 @@ namespace clsCertificateClasses
 			{
 				logger.Error("Error adding activity Log: " + Ex.Message);
 				strLogResults = strLogResults + Conversions.ToString(DateAndTime.Now) + " - Error adding to activity Log: " + Ex.Message;
+				subCloseDBConnection(ref connection, ref logger);
 			}
 			return lGUID;
 		}
@@ -658,7 +659,7 @@ namespace clsCertificateClasses
 			
 			//Query table to see if the host name is there
 			dataAdapter.SelectCommand = new OdbcCommand("Select fenteno_host_GUID,fenteno_host_Name from fenteno_Host where fenteno_host_Name=?");
-			dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_Name", strHostName);
+			dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_Name", strTmpHost);
 			dataAdapter.SelectCommand.Connection = connection;
 			objCommandBuilder = new OdbcCommandBuilder(dataAdapter);
 			objCommandBuilder.ConflictOption = ConflictOption.OverwriteChanges;
@@ -685,8 +686,10 @@ namespace clsCertificateClasses
 			else
 			{
 				strHostID = Conversions.ToString(dataTable.Rows[0]["fenteno_host_GUID"]);
+				subCloseDBConnection(ref connection, ref logger);
 				return strHostID;
 			}
+			subCloseDBConnection(ref connection, ref logger);
 			return strHostID;
 		}
 
@@ -710,6 +713,7 @@ namespace clsCertificateClasses
 			connection = new OdbcConnection(myConnectionString); //instantiate the connection to one for the caller passed into the function 
 
 			strHostID = "";
+			structHost.structAlias = structHost.structAlias.Split('/').ElementAt(0);	//the name is kept without a slash suffix, as fcnGetHostMachineID keeps it
 			log4net.ILog loggerDebug = logger;
 			loggerDebug.Debug("Host Information: Name:" + structHost.structAlias + ", IPv4:" + structHost.structIPAddress + ", IPv6:" + structHost.structIPv6Address);
 
@@ -720,24 +724,24 @@ namespace clsCertificateClasses
 			{
 				dataAdapter.SelectCommand = new OdbcCommand("Select fenteno_host_GUID,fenteno_host_Name,fenteno_host_IPAddress,fenteno_host_IPv6Address from fenteno_Host where fenteno_host_Name=? or fenteno_host_IPAddress=?");
 				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_Name", structHost.structAlias);
-				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_IPAddress", structHost.structIPAddress);
+				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_IPAddress", structHost.structIPAddress == "" ? (object)DBNull.Value : structHost.structIPAddress);	//a blank address matches no host
 				dataAdapter.SelectCommand.Connection = connection;
 			}
 			else
 			{
 				dataAdapter.SelectCommand = new OdbcCommand("Select fenteno_host_GUID,fenteno_host_Name,fenteno_host_IPAddress,fenteno_host_IPv6Address from fenteno_Host where fenteno_host_Name=? or fenteno_host_IPAddress=? or fenteno_host_IPv6Address=?");
 				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_Name", structHost.structAlias);
-				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_IPAddress", structHost.structIPAddress);
+				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_IPAddress", structHost.structIPAddress == "" ? (object)DBNull.Value : structHost.structIPAddress);
 				dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_host_IPv6Address", structHost.structIPv6Address);
 				dataAdapter.SelectCommand.Connection = connection;
 			}
 
 			objCommandBuilder = new OdbcCommandBuilder(dataAdapter);
 			objCommandBuilder.ConflictOption = ConflictOption.OverwriteChanges;
-			dataAdapter.Fill(dataTable);
 			//Check the return, and if the host is not there, then add it.
 			try
 			{
+				dataAdapter.Fill(dataTable);
 				if (dataTable.Rows.Count == 0)
 				{   //No host in DB, so add the host with the IP Address to the database
 					dataAdapter.InsertCommand = new OdbcCommand("Insert into fenteno_Host (fenteno_host_Name,fenteno_host_IPAddress,fenteno_host_IPv6Address) Values (?,?,?)");
@@ -811,6 +815,7 @@ namespace clsCertificateClasses
 				catch (Exception Ex)
 				{
 					logger.Error("Error setting machine ID in database", Ex);
+					return "Failed";
 				}
 				logger.Debug("Created the collector in the table");
 					
@@ -864,7 +869,7 @@ namespace clsCertificateClasses
 		{
 			//Takes our standard connection and returns a data table based upon a query
 			//created by the SQL server
-			string strQueryOut = null;
+			string strQueryOut = strSelectString + strQueryInString + strOrderString;	//all records unless paged below
 			OdbcConnection connection;
 			OdbcDataAdapter dataAdapter = new OdbcDataAdapter();
 			DataTable dataTable = new DataTable();
@@ -1074,8 +1079,8 @@ namespace clsCertificateClasses
 			string strResults;
 
 			dataTable = fcnPullDataFromDB(ref connDB, "Select fenteno_notify_GUID,fenteno_notify_Body,fenteno_notify_From,fenteno_notify_Subject,fenteno_notify_Server,fenteno_notify_Port,fenteno_notify_UseSSL,fenteno_notify_AuthRequired,fenteno_notify_AuthUser,fenteno_notify_AuthPassword,fenteno_notify_Timeout from fenteno_notification", ref logger);
-			strResults = "Success";
-			if (dataTable.Rows.Count > 0)
+			strResults = (dataTable == null) ? "Failed" : "Success";
+			if (dataTable != null && dataTable.Rows.Count > 0)
 			{                                
 				strBody = "<body>" + dataTable.Rows[0]["fenteno_notify_Body"] + "</body>"; //support HTML
 				strBody = strBody.Replace("\r\n", "<br>"); 
@@ -1131,6 +1136,8 @@ namespace clsCertificateClasses
 					strResults = "Failed";
 				}
 			}
+			objMsg.Dispose();
+			objClient.Dispose();
 			return strResults;
 		}
 
