@@ -16,10 +16,10 @@ Public Class CollectorTests
         Start("req -x509 -newkey rsa:2048 -nodes -keyout collector.key -out collector.pem -subj /CN=collector-test -days 2").WaitForExit()
     End Sub
 
-    ''' <summary>One timer tick, as the service's timer gives it, with the collector named Test.</summary>
-    Private Sub Tick()
+    ''' <summary>One timer tick, as the service's timer gives it, with the collector named Test; localHostKnown False: as after a failed DNS lookup at start.</summary>
+    Private Sub Tick(Optional localHostKnown As Boolean = True)
         File.WriteAllText(Path.Combine(TestDb.Folder, "CollectorName.dat"), "<SolroVik><CollectorInfo><CollectorName>Test</CollectorName></CollectorInfo></SolroVik>")
-        agent.structMyHostInfo = agent.fcnGetLocalIP()
+        agent.structMyHostInfo = If(localHostKnown, agent.fcnGetLocalIP(), Nothing)
         agent.myTimer_Handler(Nothing, CType(Activator.CreateInstance(GetType(Timers.ElapsedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {CObj(Now)}, Nothing), Timers.ElapsedEventArgs))
     End Sub
 
@@ -71,6 +71,17 @@ Public Class CollectorTests
         ' one period late by under a period: NextRun moves one day from the old NextRun; the later job is left alone
         Assert.Equal(due.AddDays(1), TestDb.Query("SELECT smnswr_scan_NextRun FROM smnswr_scanlist WHERE smnswr_scan_GUID=" & storeJob).Rows(0)(0))
         Assert.Equal(due.AddDays(2), TestDb.Query("SELECT smnswr_scan_NextRun FROM smnswr_scanlist WHERE smnswr_scan_GUID=" & laterJob).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub StoreJobRunsWhenLocalHostNameWasNotFoundAtStart()
+        TestDb.Reset()
+        AddJob("Windows Certificate Store", Net.Dns.GetHostName(), Nothing, 1, Now.Date.AddDays(3), 1)
+        Tick(False)
+        TestDb.Exec("UPDATE smnswr_scanlist SET smnswr_scan_AgentID=(SELECT MAX(fenteno_agent_GUID) FROM fenteno_agent)")
+        Tick(False)
+        ' the host is read as a remote one (its store opens empty here) and is recorded
+        Assert.Equal(Net.Dns.GetHostEntry(Net.Dns.GetHostName()).HostName, TestDb.Query("SELECT fenteno_host_Name FROM fenteno_host").Rows(0)(0))
     End Sub
 
     <Fact>

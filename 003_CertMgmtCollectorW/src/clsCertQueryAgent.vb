@@ -123,8 +123,8 @@ Public Class clsCertQueryAgent
                     ' Quotes are doubled for the SQL literal. The collector key is the machine
                     ' name and agent name joined by "_", as logged above.
                     datasetAgentScanList = clsCertInfo.fcnPullDataFromDB(connDBCW, "Select * from agentscanlist_view where agview_agentname='" & Replace(strMachineName, "'", "''") & "_" & Replace(clsCertInfo.strAgentName, "'", "''") & "' and agview_enabled='1'", logger)
-                    logger.Debug("Rows to process=" & datasetAgentScanList.Rows.Count)
                     If Not IsNothing(datasetAgentScanList) Then
+                        logger.Debug("Rows to process=" & datasetAgentScanList.Rows.Count)
                         If datasetAgentScanList.Rows.Count > 0 Then
                             Try
 
@@ -201,13 +201,14 @@ Public Class clsCertQueryAgent
                                             iIncrement = 1
                                             If iNextRunTimeDiff >= iFrequencyTotalMinutes Then
                                                 ' When the run is at least one period late, the
-                                                ' number of periods to add is the lateness divided
-                                                ' by the period, rounded. For example, 1 day = 1440
+                                                ' number of periods to add is the whole periods of
+                                                ' lateness plus one. For example, 1 day = 1440
                                                 ' minutes and 2.6 days late = 3744 minutes gives
-                                                ' 3744 / 1440 = 2.6, which rounds to 3, so NextRun
-                                                ' moves 3 days forward and lands 0.4 days ahead.
+                                                ' 3744 \ 1440 + 1 = 3, so NextRun moves 3 days
+                                                ' forward and lands 0.4 days ahead; 1.4 days late
+                                                ' gives 2 and lands 0.6 days ahead.
                                                 ' Under one period late, it moves one period.
-                                                iIncrement = CType(Math.Round(iNextRunTimeDiff / iFrequencyTotalMinutes), Integer)
+                                                iIncrement = iNextRunTimeDiff \ iFrequencyTotalMinutes + 1
                                                 If iIncrement = 0 Then iIncrement = 1
                                             End If
                                             ' Rows(0) expects exactly one scanlist row for this
@@ -250,11 +251,11 @@ Public Class clsCertQueryAgent
                                 logger.Error("Error processing scheduled run", ex)
                             End Try
                         End If
+                        datasetAgentScanList.Dispose()
+                        datasetAgentScanList = Nothing
                     Else
                         logger.Error("There was a problem connecting to the database for collector: " & dataSourceName)
                     End If
-                    datasetAgentScanList.Dispose()
-                    datasetAgentScanList = Nothing
                 End If
             Else
                 logger.Error("Error reading properties file")
@@ -280,7 +281,7 @@ Public Class clsCertQueryAgent
 
 
         'if we have a log record update it to cancelled
-        If Not IsNothing(iLogRecordGUID) Then
+        If iLogRecordGUID <> 0 Then
             clsCertInfo.subUpdateLogRecord(connDBMisc, iLogRecordGUID, Now, "Cancelled", logger, "Incomplete")
         End If
 
@@ -444,7 +445,7 @@ Public Class clsCertQueryAgent
             ' The host counts as this machine only when its name matches the DNS name found at
             ' startup. The local store is then opened by name, and other hosts use the
             ' "\\host\Store" form.
-            If structSingleHost.structAlias = structMyHostInfo.structAlias.ToString Then
+            If structSingleHost.structAlias = structMyHostInfo.structAlias Then
                 bLocalHost = True
             End If
             If datarowHost("agview_TrustedRootCA_JKS").ToString = "1" Then
@@ -526,6 +527,7 @@ Public Class clsCertQueryAgent
             ' fcnGetHostID signals failure with the string "Failed".
             If strHostID = "Failed" Then
                 logger.Debug("Unable to retrieve host ID")
+                certStore.Close()
                 Return False
             End If
             iOwnerID = clsCertInfo.fcnGetOwnerID(connDBMisc, strHostID, logger)
@@ -545,6 +547,7 @@ Public Class clsCertQueryAgent
             Return True
         Catch ex As Exception
             logger.Debug("Error opening certStore on host: " & structSingleHost.structAlias & ", Error: " & ex.Message.ToString)
+            certStore.Close()
             Return False
         End Try
     End Function
@@ -658,7 +661,8 @@ Public Class clsCertQueryAgent
                 strCommonName = clsCertInfo.fcnGetHostID(connDBMisc, strServerName, logger)
                 If strCommonName = "Failed" Then
                     'bad things happened
-                    Exit Sub
+                    responseWeb.Close()
+                    Exit Try
                 End If
                 iOwnerID = clsCertInfo.fcnGetOwnerID(connDBMisc, strCommonName, logger)
                 ' The host ID must be numeric here. CInt throws otherwise, and the catch skips
