@@ -75,6 +75,6 @@ Public Class LibraryTests
         sec.subUpdateHostInformation(Nothing, unresolved("web02"), logger)
         Assert.Equal(id, CStr(TestDb.Query("SELECT fenteno_host_GUID FROM fenteno_host WHERE fenteno_host_Name='web01'").Rows(0)(0)))
         Assert.Equal(2, TestDb.Query("SELECT * FROM fenteno_host").Rows.Count)
-        Assert.Equal(before, openConnections())
+        Assert.InRange(openConnections(), 0, before) ' connections that other tests left open may close meanwhile
     End Sub
 End Class
