@@ -382,8 +382,7 @@ Public Class AdminFormTests
                  Link(frm.lnklblManageKeystorePwds)
                  Dim p = Global.CertMgmtUI.My.MyProject.Forms.frmPasswords
                  Dim sec = TestDb.NewSecurity()
-                 Dim open = Function() CInt(Scalar("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB = DATABASE()"))
-                 Dim idle = open()
+                 Dim idle = TestDb.OpenConnections()
                  Dim stored = Function() TestDb.Query("SELECT smnswr_pwds_Passwords FROM smnswr_keystorepwds ORDER BY smnswr_pwds_GUID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
                  For Each pwd In {"changeit", "p@ss2"}
                      p.txtPassword.Text = pwd
@@ -407,7 +406,7 @@ Public Class AdminFormTests
                  Assert.Equal("Delete password", Dialogs(AddressOf p.btnDelete.PerformClick, "Yes").Single().Caption)
                  Assert.Equal({"p@ss2"}, stored().Select(Function(e) sec.fcnDecrypt(e, TestDb.logger)).ToArray())
                  Assert.Equal("Deleted!", p.stsLabel.Text)
-                 Assert.True(open() <= idle, "the saves and the delete close their connections")
+                 Assert.True(TestDb.OpenConnections() <= idle, "the saves and the delete close their connections")
                  p.Close()
                  frm.Close()
              End Sub)

@@ -65,9 +65,8 @@ Public Class LibraryTests
     <Fact>
     Public Sub HostRowsKeepNamesWithoutSlashSuffixOneRowPerHostAndConnectionsClosed()
         TestDb.Reset()
-        Dim openConnections = Function() CInt(TestDb.Query("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB='" & TestDb.Database & "'").Rows(0)(0))
         Dim unresolved = Function(name As String) New clsCertificateClasses.clsSecurity.structHostInfo With {.structAlias = name, .structIPAddress = "", .structIPv6Address = ""}
-        Dim before As Integer = openConnections()
+        Dim before As Integer = TestDb.OpenConnections()
         ' as the collector records a host, then looks up its ID
         sec.subUpdateHostInformation(Nothing, unresolved("web01/app"), logger)
         Dim id As String = sec.fcnGetHostID(Nothing, "web01/app", logger)
@@ -75,6 +74,6 @@ Public Class LibraryTests
         sec.subUpdateHostInformation(Nothing, unresolved("web02"), logger)
         Assert.Equal(id, CStr(TestDb.Query("SELECT fenteno_host_GUID FROM fenteno_host WHERE fenteno_host_Name='web01'").Rows(0)(0)))
         Assert.Equal(2, TestDb.Query("SELECT * FROM fenteno_host").Rows.Count)
-        Assert.InRange(openConnections(), 0, before) ' connections that other tests left open may close meanwhile
+        Assert.InRange(TestDb.OpenConnections(), 0, before) ' connections that other tests left open may close meanwhile
     End Sub
 End Class

@@ -65,8 +65,7 @@ Public Class ProcessEngineTests
     <Fact>
     Public Sub PerHostVariantUpdatesKnownBackslashPathsAndClosesItsConnections()
         TestDb.Exec("INSERT INTO fenteno_host (fenteno_host_GUID,fenteno_host_Name) VALUES (1,'hostone')")
-        Dim connections = Function() TestDb.Query("Select * from information_schema.processlist where db='" & TestDb.Database & "'").Rows.Count
-        Dim before As Integer = connections()
+        Dim before As Integer = TestDb.OpenConnections()
         Stage(1, "C:\keys\one.jks", "CN=a.test", New Date(2024, 5, 1))
         engine.subProcessRecords_New()
         Stage(1, "C:\keys\one.jks", "CN=a.test", New Date(2024, 6, 1)) ' known by now: updated, not added again
@@ -74,7 +73,7 @@ Public Class ProcessEngineTests
         Dim rows As DataTable = Certs()
         Assert.Equal(1, rows.Rows.Count)
         Assert.Equal(New Date(2024, 6, 1), rows.Rows(0)("fenteno_certs_LastScanDate"))
-        Assert.InRange(connections(), 0, before) ' connections that other tests left open may close meanwhile
+        Assert.InRange(TestDb.OpenConnections(), 0, before) ' connections that other tests left open may close meanwhile
     End Sub
 
     ''' <summary>Runs one PE check on a single schedule row; returns the row afterwards.</summary>

@@ -50,6 +50,11 @@ Public Module TestDb
         End Using
     End Function
 
+    ''' <summary>Connections the server holds to the test database, the one asking included.</summary>
+    Public Function OpenConnections() As Integer
+        Return Query("SELECT * FROM information_schema.PROCESSLIST WHERE DB='" & Database & "'").Rows.Count
+    End Function
+
     Public Function Query(sql As String) As DataTable
         Dim table As New DataTable
         Using adapter As New OdbcDataAdapter(sql, Connection & ";Uid=certmgmt;Pwd=certmgmt;")
