@@ -21,7 +21,7 @@ Partial Public Class frmManageCertificates
 		Dim iCurrentRowNumber As Integer
 		Dim iStartRow As Integer
 		' Returns at once while a page is being loaded into the grid; the flag is set before the
-		' DoEvents below and cleared once filling ends.
+		' grid repaints below and cleared once filling ends.
 		If bLoading = True Then Exit Sub
 
 		'remove all rows since we are reading a new page
@@ -33,11 +33,11 @@ Partial Public Class frmManageCertificates
 			grdColumn.HeaderCell.SortGlyphDirection = System.Windows.Forms.SortOrder.None
 		Next
 
-		' Lets the cleared grid repaint before the database call. Other queued events also run
-		' here, so bLoading is set first: a page button clicked meanwhile does not load a second
-		' page into the same grid.
+		' Lets the cleared grid repaint before the database call. Only the grid is repainted:
+		' clicks and view changes queued meanwhile run once this page is filled, so none of them
+		' loads a second page into the same grid.
 		bLoading = True
-		System.Windows.Forms.Application.DoEvents()
+		grdAllCertificates.Refresh()
 
 		'Fill out record for this page
 		If txtCurrentPage.Text.Length = 0 Then
