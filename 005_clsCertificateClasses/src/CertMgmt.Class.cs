@@ -350,7 +350,7 @@ namespace clsCertificateClasses
 
 			try
 			{
-				dataTable = fcnPullDataFromDB(ref connDB, "Select fenteno_host_OwnerID from fenteno_host where fenteno_host_GUID='" + Convert.ToString(strHostID).Replace("'", "''") + "'", ref logger);
+				dataTable = fcnPullDataFromDB(ref connDB, "Select fenteno_host_OwnerID from fenteno_host where fenteno_host_GUID='" + strHostID.Replace("'", "''") + "'", ref logger);
 				if (dataTable.Rows.Count > 0)
 				{
 					if (!Information.IsDBNull(dataTable.Rows[0]["fenteno_host_OwnerID"]))
@@ -419,21 +419,19 @@ namespace clsCertificateClasses
 			//parse it if it is an IP address
 			if (IPAddress.TryParse(hostname, out objIPAddress))
 			{
-				IPAddress Address = IPAddress.Parse(hostname);
-				hostname = Address.ToString();
+				hostname = objIPAddress.ToString();
 			}
 
 			try
 			{
 				//query DNS to get IP address and match to IP protocol addresses
 				objHostEntry = Dns.GetHostEntry(hostname);
-				structHost.structAlias = objHostEntry.HostName.ToString();
+				structHost.structAlias = objHostEntry.HostName;
 				for (int i = 0; i <= objHostEntry.AddressList.Length - 1;i++)
 				{
 					logger.Debug("Parsing the IP Address");
 					if (IPAddress.TryParse(objHostEntry.AddressList.GetValue(i).ToString(),out objIPAddress))
 					{
-						objIPAddress = IPAddress.Parse(objHostEntry.AddressList.GetValue(i).ToString());
 						AddressFamily objAddressFamily = objIPAddress.AddressFamily;
 						if (objAddressFamily == AddressFamily.InterNetwork)
 						{
@@ -452,16 +450,16 @@ namespace clsCertificateClasses
 						}
 					}
 				}
-				logger.Debug("hostname:" + structHost.structAlias.ToString() + ", IPv4:" + structHost.structIPAddress + ", IPv6:" + structHost.structIPv6Address);
+				logger.Debug("hostname:" + structHost.structAlias + ", IPv4:" + structHost.structIPAddress + ", IPv6:" + structHost.structIPv6Address);
 			}
 			catch (Exception Ex)
 			{
-				logger.Debug("Error getting host information from DNS: " + hostname + ", Error: " + Ex.Message.ToString());
+				logger.Debug("Error getting host information from DNS: " + hostname + ", Error: " + Ex.Message);
 			}
 
 			try
 			{
-				if (string.IsNullOrEmpty(structHost.structAlias.ToString()) == true)
+				if (string.IsNullOrEmpty(structHost.structAlias) == true)
 				{  //Alias blank, set to input IP and complete the row
 					structHost.structAlias = strIP;
 				}
@@ -566,10 +564,9 @@ namespace clsCertificateClasses
 
 		public bool fcnReadPropertiesFile(string strXMLFile, ref ILog logger)
 		{
-			//This function reads the config.xml file for the database connection strings and other values
+			//This function reads the properties file (XML) for the database connection strings and other values
 			XmlDocument myDoc = new XmlDocument();
 			myDoc.XmlResolver = null;
-			bool fcnReadPropertiesFile;
 
 			try
 			{
@@ -598,14 +595,13 @@ namespace clsCertificateClasses
 						}
 					}
 				}
-				fcnReadPropertiesFile = true;
+				return true;
 			}
 			catch (Exception Ex)
 			{
 				logger.Error("Error reading properties file: " + strXMLFile + ", " + Ex.Message);
-				fcnReadPropertiesFile = false;
+				return false;
 			}
-			return fcnReadPropertiesFile;
 		}
 
 
@@ -704,18 +700,14 @@ namespace clsCertificateClasses
 			OdbcCommandBuilder objCommandBuilder;
 			OdbcConnection connection;
 			OdbcDataAdapter dataAdapter = new OdbcDataAdapter();
-			DataRow objRow;
 			DataTable dataTable = new DataTable();
-			string strHostID;
 
 			//USING GLOBALS Right now
 			string myConnectionString = strConnection + ";Uid=" + strUserID + ";Pwd=" + strPassword + ";";
 			connection = new OdbcConnection(myConnectionString); //instantiate the connection to one for the caller passed into the function 
 
-			strHostID = "";
 			structHost.structAlias = structHost.structAlias.Split('/').ElementAt(0);	//the name is kept without a slash suffix, as fcnGetHostMachineID keeps it
-			log4net.ILog loggerDebug = logger;
-			loggerDebug.Debug("Host Information: Name:" + structHost.structAlias + ", IPv4:" + structHost.structIPAddress + ", IPv6:" + structHost.structIPv6Address);
+			logger.Debug("Host Information: Name:" + structHost.structAlias + ", IPv4:" + structHost.structIPAddress + ", IPv6:" + structHost.structIPv6Address);
 
 			connection = fcnOpenDBConnection(ref logger);
 			
@@ -770,7 +762,6 @@ namespace clsCertificateClasses
 			//dispose:
 			dataTable.Dispose();
 			dataTable = null;
-			objRow = null;
 			dataAdapter.Dispose();
 			dataAdapter = null;
 			objCommandBuilder.Dispose();
@@ -782,7 +773,7 @@ namespace clsCertificateClasses
 
 		public string fcnCheckForAgentRecord(ref OdbcConnection connDB, string strAgentName, string strServerName, ref ILog logger)
 		{
-			//This function looks in the database for the host ID for the host name passed in
+			//This function looks in the database for the collector record of the server and collector name passed in
 			OdbcCommandBuilder objCommandBuilder;
 			OdbcConnection connection;
 			OdbcDataAdapter dataAdapter = new OdbcDataAdapter();
@@ -793,13 +784,13 @@ namespace clsCertificateClasses
 			string myConnectionString = strConnection + ";Uid=" + strUserID + ";Pwd=" + strPassword + ";";
 			connection = new OdbcConnection(myConnectionString); //instantiate the connection to one for the caller passed into the function 
 
-			//Query table to see if the host name is there
+			//Query table to see if the collector is there
 			dataAdapter = new OdbcDataAdapter("Select fenteno_agent_GUID,fenteno_agent_Name,fenteno_agent_Server,fenteno_agent_Type,fenteno_agent_Server_Agent from fenteno_agent where fenteno_agent_Server_Agent=?", connection);
 			dataAdapter.SelectCommand.Parameters.AddWithValue("@fenteno_agent_Server_Agent", strServerName + "_" + strAgentName);
 			objCommandBuilder = new OdbcCommandBuilder(dataAdapter);
 			objCommandBuilder.ConflictOption = ConflictOption.OverwriteChanges;
 			dataAdapter.Fill(dataTable);
-			//Check the return, and if the host is not there, then add it.
+			//Check the return, and if the collector is not there, then add it.
 			if (dataTable.Rows.Count == 0)
 			{
 				objRow = dataTable.NewRow();
@@ -905,14 +896,7 @@ namespace clsCertificateClasses
 				}
 				try
 				{
-					if (iMaxRecords > 0)
-					{
-						dataAdapter.Fill(dataTable);
-					}
-					else
-					{
-						dataAdapter.Fill(dataTable);
-					}
+					dataAdapter.Fill(dataTable);
 					logger.Debug("Successfully loaded the records");
 					return dataTable;
 				}
@@ -977,7 +961,6 @@ namespace clsCertificateClasses
 			//This function uses recursion and Microsoft vb 6 style coding to cycle through the directories
 			//and handle cert file types. The function adds all found key stores to a collection
 			Microsoft.VisualBasic.Collection colFolders = new Microsoft.VisualBasic.Collection();
-			object vFolder;
 			string sFile;
 			strFolder = fcnTrailingSlash(strFolder);
 			sFile = Microsoft.VisualBasic.FileSystem.Dir(strFolder + strFileSpec,FileAttribute.Normal);
@@ -1002,9 +985,8 @@ namespace clsCertificateClasses
 				}
 
 				//enumerate through colFolders
-				foreach (object vFolder2 in colFolders)
+				foreach (object vFolder in colFolders)
 				{
-					vFolder = vFolder2;
 					subRecursiveDir(colFiles, strFolder + Conversions.ToString(vFolder), strFileSpec, true);
 				}
 			}
@@ -1291,13 +1273,11 @@ namespace clsCertificateClasses
 				cryptStream.Write(DecodeBytes, 0, DecodeBytes.Length);
 				cryptStream.FlushFinalBlock();
 
-				System.Text.Encoding Enc = System.Text.Encoding.UTF8;
-
-				return Enc.GetString(memStream.ToArray());
+				return Encoding.UTF8.GetString(memStream.ToArray());
 			}
 			catch (Exception Ex)
 			{
-				logger.Error("Decryption error: " + Ex.Message.ToString());
+				logger.Error("Decryption error: " + Ex.Message);
 				return strTextToDecrypt;
 			}
 		}
