@@ -52,7 +52,7 @@ Public Class frmHostAdmin
                 'First clear any old data from the fields
                 Call subClearFields()
 
-                ' Create the MySQL Command
+                ' Open DB Connection
                 connDB = clsCertInfo.fcnOpenDBConnection(logger)
 
                 ' Execute the command and see if there is a result
@@ -177,13 +177,11 @@ Public Class frmHostAdmin
     Public Function fcnAddUpdateHost() As Boolean
         'Need to add or update the host
         Dim connDB As Odbc.OdbcConnection = Nothing
-        Dim m_dataTable, m_dataTable_modified As DataTable
+        Dim m_dataTable As DataTable
         m_dataTable = New DataTable
-        m_dataTable_modified = New DataTable
         Dim m_sqlDa As New Odbc.OdbcDataAdapter
         Dim m_CB As Odbc.OdbcCommandBuilder
         Dim dr As DataRow
-        Dim strSQLCmd As String = ""
 
         'Turn cursor into hourglass
         Cursor.Current = Cursors.WaitCursor

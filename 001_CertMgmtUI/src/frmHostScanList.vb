@@ -85,13 +85,12 @@ Public Class frmHostScanList
 		Dim dbCmd As OdbcCommandBuilder
 		Dim dbAdapter As OdbcDataAdapter
 		Dim drNewRow As DataRow
-		Dim intPathLen As Integer
+		Dim intIndex As Integer
 		Dim dtHosts As New DataTable
 		Dim dtAgent As New DataTable
 		Dim strIndividualCerts As String = Nothing
 		Dim lgOwnerID As Long
 		dbAdapter = New OdbcDataAdapter
-		Dim strSQLStatement As String = ""
 		Cursor.Current = Cursors.WaitCursor
 		Try
 			connDB = clsCertInfo.fcnOpenDBConnection(logger)
@@ -144,8 +143,8 @@ Public Class frmHostScanList
 					' and the trailing one is removed, e.g. ".cer" and "mycert.pem" become
 					' ".cer;mycert.pem". subEditScanInformation splits on the same character.
 					If chkThirdPartyCAs.Checked = True AndAlso lstIndividualCerts.Items.Count > 0 Then
-						For intPathLen = 0 To lstIndividualCerts.Items.Count - 1
-							strIndividualCerts = strIndividualCerts & Me.lstIndividualCerts.Items.Item(intPathLen).ToString & ";"
+						For intIndex = 0 To lstIndividualCerts.Items.Count - 1
+							strIndividualCerts = strIndividualCerts & Me.lstIndividualCerts.Items.Item(intIndex).ToString & ";"
 						Next
 						If strIndividualCerts.Length > 0 Then
 							strIndividualCerts = strIndividualCerts.Substring(0, strIndividualCerts.Length - 1)
@@ -174,7 +173,7 @@ Public Class frmHostScanList
 							End If
 						Else
 							'didn't run?
-							MsgBox("There was a problem connecting to the database", 0, "Database connection failed")
+							MsgBox("There was a problem connecting to the database", MsgBoxStyle.OkOnly, "Database connection failed")
 						End If
 					End If
 
@@ -464,7 +463,7 @@ Public Class frmHostScanList
 							End If
 						Else
 							'didn't run?
-							MsgBox("There was a problem connecting to the database", 0, "Database connection failed")
+							MsgBox("There was a problem connecting to the database", MsgBoxStyle.OkOnly, "Database connection failed")
 						End If
 					End If
 				End If
@@ -590,7 +589,7 @@ Public Class frmHostScanList
 			If Me.txtHostPort.Text.Length > 0 And Not Me.txtHostPort.Text.StartsWith("\") And Not Me.txtHostPort.Text.StartsWith("/") Then
 				Me.txtHostPort.Text = "\" & Me.txtHostPort.Text
 			End If
-			Me.txtHostPort.Text = Me.txtHostPort.Text.ToString.Replace("/", "\")
+			Me.txtHostPort.Text = Me.txtHostPort.Text.Replace("/", "\")
 		End If
 	End Sub
 	Private Sub txtHostPort_MouseHover(sender As Object, e As System.EventArgs) Handles txtHostPort.MouseHover
@@ -636,10 +635,10 @@ Public Class frmHostScanList
 		End If
 	End Sub
 	Private Sub btnRemoveSingleCert_Click(sender As System.Object, e As System.EventArgs) Handles btnRemoveSingleCert.Click
-		Dim intPathLen As Integer
+		Dim intIndex As Integer
 		' The loop count is the number of selected items at entry. Each pass removes the item at
 		' SelectedIndex.
-		For intPathLen = 0 To Me.lstIndividualCerts.SelectedItems.Count - 1
+		For intIndex = 0 To Me.lstIndividualCerts.SelectedItems.Count - 1
 			Me.lstIndividualCerts.Items.RemoveAt(Me.lstIndividualCerts.SelectedIndex)
 		Next
 	End Sub
@@ -706,7 +705,6 @@ Public Class frmHostScanList
 	End Sub
 	Function fcnGetIPAddressRange(strAddresses As String) As Generic.List(Of String)
 		Dim startAddress As IPAddress = Nothing
-		Dim endAddress As IPAddress = Nothing
 		Dim ipAddresses As New Generic.List(Of String)
 		Dim IPPrefix As String = ""
 		Dim strAddress As String

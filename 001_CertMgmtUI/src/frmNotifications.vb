@@ -1,4 +1,3 @@
-Imports CertificateMgmt
 Imports System.Net.Mail
 Imports System.Data.Odbc
 ''' <summary>
@@ -99,7 +98,7 @@ Public Class frmNotifications
 
 
     Private Sub btnTestEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestEmail.Click
-        '1. send test email
+        'send test email
         Dim objSMTPCLient As New SmtpClient
         Dim objEMailMessage As New MailMessage
         Dim strExpiringCerts As String
@@ -111,7 +110,6 @@ Public Class frmNotifications
             ' A one-row sample table shows the layout that replaces the placeholder, dated today.
             strExpiringCerts = ("<table border=2><tr><th>Host</th><th>Path</th><th>Subject</th><th>Expiration Date</th></tr>")
             strExpiringCerts = strExpiringCerts & "<tr><td> Your Host Here</td><td>c:\your\certificate\path</td><td>Certificate Subject</td><td>" & FormatDateTime(Now, DateFormat.ShortDate) & "</td></tr></table>"
-            strEmailBody = ""
             ' Line breaks become <br> because the body is sent as HTML. Any markup typed in the
             ' body passes through unchanged.
             strEmailBody = "<body>" & Me.txtEmailBody.Text & "</body>"
@@ -443,7 +441,7 @@ Public Class frmNotifications
         Call subGetNFScheduledTimes()
     End Sub
 
-    Private Sub btnSaveNotify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveSchedule.Click
+    Private Sub btnSaveSchedule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveSchedule.Click
         Me.statuslabel.Text = "Saving Notification schedule"
         Try
             connDB = clsCertInfo.fcnOpenDBConnection(logger)
@@ -517,7 +515,7 @@ Public Class frmNotifications
         Me.statuslabel.Text = "Enable/Disable sending notifications"
     End Sub
 
-    Private Sub btnSaveNotify_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveSchedule.MouseHover
+    Private Sub btnSaveSchedule_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveSchedule.MouseHover
         Me.statuslabel.Text = "Save Notification settings"
     End Sub
 

@@ -62,7 +62,6 @@ Public Class frmOwnerAdmin
         Dim dtaConfig As New Data.Odbc.OdbcDataAdapter
         Dim cbConfig As Data.Odbc.OdbcCommandBuilder = Nothing
         Dim drConfig As DataRow = Nothing
-        Dim strSQL As String = ""
         Cursor.Current = Cursors.WaitCursor
 
         ' A new owner, or an owner renamed from the name selected in the list, is checked against

@@ -1,7 +1,5 @@
 Imports System.Data.Odbc
-Imports CertificateMgmt.clsCertInfo
 Imports Microsoft.VisualBasic.ControlChars
-Imports CertificateMgmt
 ''' <summary>
 ''' Lists the stored keystore passwords. colPassword holds the stored encrypted text, or the
 ''' decrypted text while chkShowPasswords is checked. The hidden lblPasswordGUID holds the key of
@@ -134,8 +132,7 @@ Public Class frmPasswords
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim bAns As Boolean
-        Dim lUserResp As Long = MsgBox("Are you sure you want to delete this password?", MsgBoxStyle.YesNo, "Delete password")
-        If lUserResp = MsgBoxResult.Yes Then
+        If MsgBox("Are you sure you want to delete this password?", MsgBoxStyle.YesNo, "Delete password") = MsgBoxResult.Yes Then
             Try
                 connDB = clsCertInfo.fcnOpenDBConnection(logger)
                 If Not IsNothing(connDB) Then

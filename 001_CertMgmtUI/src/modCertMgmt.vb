@@ -1,15 +1,12 @@
 Module modCertMgmt
 
-#Region "Existing Code"
     Public clsCertInfo As New clsCertificateClasses.clsSecurity
     Public strHostTypes() = {"Windows Certificate Store", "Java Keystore", "URL"}
     Public strAgentTypes() = {"Windows Service", "Java"}
     Public iStartNotify As Integer = 90
     Public bLoading As Boolean = False
     Public lngEval As Long
-#End Region
 
-#Region "My Changes"
     Public bRegistered As Boolean
 
     'Company props
@@ -28,7 +25,6 @@ Module modCertMgmt
 
     'logging
     Public logger As log4net.ILog = log4net.LogManager.GetLogger("CertMgmt")
-#End Region
 
     Public Function ValidateCertificate(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
         ' Always accept
@@ -66,14 +62,14 @@ Module modCertMgmt
 
     End Function
 
-    Public Function fcnGetOwnerName(ByVal strOwnerID As Long) As String
+    Public Function fcnGetOwnerName(ByVal lngOwnerID As Long) As String
 
         Dim strOwnerName As String = Nothing
         Try
             connDB = clsCertInfo.fcnOpenDBConnection(logger)
             If Not IsNothing(connDB) Then
                 If connDB.State.ToString = "Open" Then
-                    Dim dtCheckFile As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_owner_Name from fenteno_Owner Where fenteno_owner_GUID=" & strOwnerID, logger)
+                    Dim dtCheckFile As DataTable = clsCertInfo.fcnPullDataFromDB(connDB, "Select fenteno_owner_Name from fenteno_Owner Where fenteno_owner_GUID=" & lngOwnerID, logger)
                     If dtCheckFile.Rows.Count > 0 Then
                         strOwnerName = CStr(dtCheckFile.Rows(0).Item("fenteno_owner_Name"))
                     Else
@@ -345,19 +341,19 @@ Module modCertMgmt
 
     End Sub
 
-    Public Function subCIDRtoIPAddressRange(ByVal strIPAddress As String) As String
+    Public Function fcnCIDRtoIPAddressRange(ByVal strIPAddress As String) As String
 
-        Dim strSubnetMaskBits As Integer
+        Dim iSubnetMaskBits As Integer
         Dim bFull32BitSubnet As UInteger
 
         'parse out network number and subnet from specified address
         ' ex:  203.0.113.105/16 becomes:
         '   > strNetworkBytes = 203.0.113.105
-        '   > strSubnetMaskBits = 16
+        '   > iSubnetMaskBits = 16
         Dim lstSegments As New List(Of String)(strIPAddress.Trim().Split("/".ToCharArray(), 2, StringSplitOptions.RemoveEmptyEntries))
 
         Dim addrNetwork As System.Net.IPAddress = System.Net.IPAddress.Parse(lstSegments(0))
-        strSubnetMaskBits = lstSegments(1)
+        iSubnetMaskBits = lstSegments(1)
 
         '32 bit unsigned integer representation of subnet mask is all 1's
         ' shifted left so that unused bits are 0
@@ -366,10 +362,10 @@ Module modCertMgmt
         ' endian system must be dealt with here so bytes are reversed on little
         ' endian systems.  bytes will be reversed back to the right order before
         ' converting back to an IP address
-        If strSubnetMaskBits >= 32 Then
+        If iSubnetMaskBits >= 32 Then
             bFull32BitSubnet = System.UInt32.MaxValue
         Else
-            bFull32BitSubnet = Not (System.UInt32.MaxValue >> strSubnetMaskBits)
+            bFull32BitSubnet = Not (System.UInt32.MaxValue >> iSubnetMaskBits)
         End If
 
         'get the network address in its IPAddress byte representation
@@ -402,10 +398,10 @@ Module modCertMgmt
         Next
 
         'create IPAddress objects with the new network and broadcast addresses
-        Dim addrBroadcast As New System.Net.IPAddress(bNetwork)
-        Dim addrMinimum As New System.Net.IPAddress(bBroadcast)
+        Dim addrRangeStart As New System.Net.IPAddress(bNetwork)
+        Dim addrRangeEnd As New System.Net.IPAddress(bBroadcast)
 
-        Return addrBroadcast.ToString & vbNewLine & addrMinimum.ToString
+        Return addrRangeStart.ToString & vbNewLine & addrRangeEnd.ToString
 
     End Function
 

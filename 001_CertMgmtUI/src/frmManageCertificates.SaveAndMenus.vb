@@ -80,7 +80,7 @@ Partial Public Class frmManageCertificates
         frmCMLog.Activate()
     End Sub
 
-    Private Sub btnTest_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
+    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Dim ipTest As IPAddress = Nothing
         ' IPAddress.Parse accepts IPv4 or IPv6 text and throws on anything else, which is shown.
         ' The message prefix is fixed, so IPv4 input is still shown in its IPv4 form.

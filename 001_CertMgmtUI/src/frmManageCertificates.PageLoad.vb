@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
 Imports System.Data.Odbc
-Imports CertificateMgmt.clsCertInfo
 Imports System.Runtime.InteropServices
 Imports System.Data
 Partial Public Class frmManageCertificates

@@ -158,7 +158,6 @@ Partial Public Class frmManageCertificates
     End Sub
 
     Public Sub subGetCertificates(strCertsToView As String, strSelectedEntry As String)
-        Dim temp As String = ""
         Dim dteEndDate As DateTime
         Dim intFirstEndDate As Integer
         Dim strEndDate As String
@@ -265,7 +264,6 @@ Partial Public Class frmManageCertificates
 
     Public Sub subGetCertificatePageCount(Optional bFromRefresh As Boolean = False)
         Dim dtb As DataTable
-        Dim temp As String
 
         If IsNothing(strSQLCertsCount) Then
             Exit Sub
@@ -301,8 +299,7 @@ Partial Public Class frmManageCertificates
             MsgBox("Error getting page count: " & ex.Message, MsgBoxStyle.Critical, "Get certificate page count failed")
         End Try
 
-        temp = "Total Certificates="
-        lblTotalCount.Text = temp & lngTotalCertCount
+        lblTotalCount.Text = "Total Certificates=" & lngTotalCertCount
 
         bLoading = False
     End Sub

@@ -1,5 +1,4 @@
 Imports System.Data.Odbc
-Imports modCertMgmt.clsCertInfo
 
 Partial Public Class frmManageCertificates
     Inherits System.Windows.Forms.Form
