@@ -68,7 +68,7 @@ Public Class clsCertProcessEngine
         Dim dateNextRun As Date
         Dim sStatus As String
         Dim bRunNow As Boolean
-        Dim x As Integer
+        Dim iFrequencyMinutes As Integer
         Dim rowSched As DataRow
 
         Select Case strSchedule
@@ -195,30 +195,30 @@ Public Class clsCertProcessEngine
                                         'Schedule next run
                                         'Calculate enough runs to get next scehduled time to be greater than system time
                                         lngMinutesSinceLastSchedule = DateDiff(DateInterval.Minute, rowSched.Item("fenteno_schd_NextRun"), Now)
-                                        ' Frequency is in days, and x becomes minutes; for
+                                        ' Frequency is in days, and iFrequencyMinutes holds it in minutes; for
                                         ' example, 7 days is 10080. The overdue time above is
                                         ' measured from the stored NextRun to the current time,
                                         ' after the run has finished.
-                                        x = rowSched.Item("fenteno_schd_Frequency")
-                                        x = x * 60 * 24
+                                        iFrequencyMinutes = rowSched.Item("fenteno_schd_Frequency")
+                                        iFrequencyMinutes = iFrequencyMinutes * 60 * 24
                                         Dim y As Integer = 1 'Number of iterations necessary to synchronize the running schedule with current time
                                         ' When NextRun is less than one interval overdue, y stays
                                         ' 1 and NextRun moves one interval.
-                                        If lngMinutesSinceLastSchedule >= x Then
+                                        If lngMinutesSinceLastSchedule >= iFrequencyMinutes Then
                                             ' The whole intervals overdue plus one put NextRun
-                                            ' after now. With a 1 day frequency (x = 1440), 3000
+                                            ' after now. With a 1 day frequency (iFrequencyMinutes = 1440), 3000
                                             ' minutes overdue gives y = 3 and NextRun lands 1320
                                             ' minutes ahead; 3700 minutes gives y = 3 and 620
                                             ' minutes ahead. A Frequency of 0 with a due NextRun
                                             ' makes this division throw; the Catch around the row
                                             ' handling logs it and the schedule row is not saved.
-                                            y = lngMinutesSinceLastSchedule \ x + 1
+                                            y = lngMinutesSinceLastSchedule \ iFrequencyMinutes + 1
                                             If y = 0 Then
                                                 y = 1
                                             End If
                                         End If
 
-                                        rowSched.Item("fenteno_schd_NextRun") = DateAdd(DateInterval.Minute, y * x, rowSched.Item("fenteno_schd_NextRun"))
+                                        rowSched.Item("fenteno_schd_NextRun") = DateAdd(DateInterval.Minute, y * iFrequencyMinutes, rowSched.Item("fenteno_schd_NextRun"))
                                     Else
                                         ' A manual run only clears RunNow and leaves NextRun
                                         ' untouched. If the row was also due, NextRun stays in the
@@ -275,14 +275,12 @@ Public Class clsCertProcessEngine
         Dim connCert, connTemp As OdbcConnection
         Dim row, rowCerts As DataRow
         Dim dateStart As Date
-        Dim sNotificationHash As String = ""
+        Dim sHashSource As String = ""
         Dim sCertHash As String = ""
-        Dim SecurityKey As String = ""
-        Dim VI As String = ""
-        Dim sqlCert, sqlInsertExistingCertsFromTemp, sqlUpdateCertsFromTemp, sqlIgnoreCertDB, sqlMostRecentTemps As OdbcDataAdapter
+        Dim sqlCert, sqlExistingCerts, sqlUpdateCertsFromTemp, sqlIgnoreCertDB, sqlMostRecentTemps As OdbcDataAdapter
         Dim tblCertsToUpdate, tblCertsFromTemp, tblCertsToUpdateFromTemp, tblIgnoreCertDB As DataTable
         Dim iRowCount As Integer
-        Dim sPath, sPathParam As String
+        Dim sPath, sPathFilter As String
         ' The connection built here is replaced on each pass by the one from fcnOpenDBConnection.
         ' connTemp is used only by adapters that open and close it themselves in Fill.
         connCert = New OdbcConnection(modCertMgmtPE.clsCertInfo.strConnection & ";Uid=" & modCertMgmtPE.clsCertInfo.strUserID & ";Pwd=" & modCertMgmtPE.clsCertInfo.strPassword & ";") 'Connection string to insert certificates in DB
@@ -377,28 +375,23 @@ Public Class clsCertProcessEngine
                                     ' HostID and Path it decides insert versus update. Alias,
                                     ' OwnerID, Version and Algorithm are not part of it, so a
                                     ' change in those alone never creates a new inventory row.
-                                    sNotificationHash = rowTempToProcess.Item("fenteno_temp_Issuer") + rowTempToProcess.Item("fenteno_temp_Subject") + rowTempToProcess.Item("fenteno_temp_SerialNumber") + rowTempToProcess.Item("fenteno_temp_NotBeforeDate") + rowTempToProcess.Item("fenteno_temp_NotAfterDate")
+                                    sHashSource = rowTempToProcess.Item("fenteno_temp_Issuer") + rowTempToProcess.Item("fenteno_temp_Subject") + rowTempToProcess.Item("fenteno_temp_SerialNumber") + rowTempToProcess.Item("fenteno_temp_NotBeforeDate") + rowTempToProcess.Item("fenteno_temp_NotAfterDate")
 
-                                    sCertHash = modCertMgmtPE.clsCertInfo.fcnGenerateHash(sNotificationHash)
+                                    sCertHash = modCertMgmtPE.clsCertInfo.fcnGenerateHash(sHashSource)
 
-                                    Select Case modCertMgmtPE.clsCertInfo.strDBType.ToUpper
-                                        Case "MYSQL"
-                                            sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
-                                        Case Else
-                                            sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
-                                    End Select
+                                    sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                     ' Single quotes are doubled so the path can stand inside the
                                     ' quoted literal of the DataTable filter expressions, which take
                                     ' backslashes as they are. The SQL lookups take the raw path as
                                     ' a parameter instead.
-                                    sPathParam = sPath.ToString.Replace("'", "''")
+                                    sPathFilter = sPath.Replace("'", "''")
 
                                     logger.Debug("Checking if certificate exists in Add table")
                                     ' tblCertsFromTemp holds only the schema plus the rows added
                                     ' in this batch. This filter therefore finds a certificate
                                     ' already queued for insert earlier in the same batch, with
                                     ' the same host, path and hash, and skips it.
-                                    iRowCount = tblCertsFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathParam & "' and fenteno_certs_Hash='" & sCertHash & "'").Count
+                                    iRowCount = tblCertsFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathFilter & "' and fenteno_certs_Hash='" & sCertHash & "'").Count
                                     If iRowCount = 0 Then
                                         logger.Debug("Cert Path=" & rowTempToProcess.Item("fenteno_temp_Path").ToString)
                                         ' The ? markers are positional in ODBC. The parameter
@@ -406,15 +399,15 @@ Public Class clsCertProcessEngine
                                         ' the order Hash, HostID, Path. connTemp is never opened
                                         ' here: Fill opens the closed connection and closes it
                                         ' again for each lookup.
-                                        sqlInsertExistingCertsFromTemp = New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_HostID,fenteno_certs_Alias,fenteno_certs_AssociatedApps,fenteno_certs_Path,fenteno_certs_Issuer,fenteno_certs_IssuedBy,fenteno_certs_Subject,fenteno_certs_Algorithm,fenteno_certs_IssuedTo,fenteno_certs_SerialNumber,fenteno_certs_Version,fenteno_certs_NotBeforeDate,fenteno_certs_NotAfterDate,fenteno_certs_Ignore,fenteno_certs_Hash,fenteno_certs_LastNotifyDate,fenteno_certs_LastScanDate " & _
+                                        sqlExistingCerts = New OdbcDataAdapter("Select fenteno_certs_GUID,fenteno_certs_OwnerID,fenteno_certs_HostID,fenteno_certs_Alias,fenteno_certs_AssociatedApps,fenteno_certs_Path,fenteno_certs_Issuer,fenteno_certs_IssuedBy,fenteno_certs_Subject,fenteno_certs_Algorithm,fenteno_certs_IssuedTo,fenteno_certs_SerialNumber,fenteno_certs_Version,fenteno_certs_NotBeforeDate,fenteno_certs_NotAfterDate,fenteno_certs_Ignore,fenteno_certs_Hash,fenteno_certs_LastNotifyDate,fenteno_certs_LastScanDate " & _
                                         "from fenteno_certificates where fenteno_certs_Hash=? and fenteno_certs_HostID=? and fenteno_certs_Path=?", connTemp)
-                                        sqlInsertExistingCertsFromTemp.SelectCommand.Parameters.AddWithValue("@Hash", sCertHash)
-                                        sqlInsertExistingCertsFromTemp.SelectCommand.Parameters.AddWithValue("@HostID", rowTempToProcess.Item("fenteno_temp_HostID"))
-                                        sqlInsertExistingCertsFromTemp.SelectCommand.Parameters.AddWithValue("@Path", rowTempToProcess.Item("fenteno_temp_Path").ToString)
+                                        sqlExistingCerts.SelectCommand.Parameters.AddWithValue("@Hash", sCertHash)
+                                        sqlExistingCerts.SelectCommand.Parameters.AddWithValue("@HostID", rowTempToProcess.Item("fenteno_temp_HostID"))
+                                        sqlExistingCerts.SelectCommand.Parameters.AddWithValue("@Path", rowTempToProcess.Item("fenteno_temp_Path").ToString)
                                         ' tblCertsToUpdate is emptied by Reset after each staging
                                         ' row, so Rows(0) below is the inventory row for this
                                         ' staging row.
-                                        sqlInsertExistingCertsFromTemp.Fill(tblCertsToUpdate)
+                                        sqlExistingCerts.Fill(tblCertsToUpdate)
                                         logger.Debug("Certificates Returned:" & tblCertsToUpdate.Rows.Count)
                                         If tblCertsToUpdate.Rows.Count > 0 Then
                                             rowCerts = tblCertsToUpdate.Rows(0)
@@ -499,7 +492,7 @@ Public Class clsCertProcessEngine
                                         End If
                                         tblCertsToUpdate.Reset()
                                         tblCertsToUpdate.Dispose()
-                                        sqlInsertExistingCertsFromTemp.Dispose()
+                                        sqlExistingCerts.Dispose()
                                     End If
                                 Next
                                 Try
@@ -588,15 +581,13 @@ Public Class clsCertProcessEngine
         Dim tblHosts As DataTable
         Dim dateStart As Date
         Dim lngHostGUID As Long
-        Dim sNotificationHash As String = ""
+        Dim sHashSource As String = ""
         Dim sCertHash As String = ""
-        Dim SecurityKey As String = ""
-        Dim VI As String = ""
         Dim rowHosts As DataRow
         Dim sqlCert, sqlUpdateCertsFromTemp, sqlIgnoreCertDB, sqlMostRecentTemps As OdbcDataAdapter
         Dim tblCertsToUpdate, tblCertsFromTemp, tblCertsToUpdateFromTemp, tblIgnoreCertDB As DataTable
         Dim iRowCount As Integer
-        Dim sPath, sPathParam As String
+        Dim sPath, sPathFilter As String
         connCert = New OdbcConnection(modCertMgmtPE.clsCertInfo.strConnection & ";Uid=" & modCertMgmtPE.clsCertInfo.strUserID & ";Pwd=" & modCertMgmtPE.clsCertInfo.strPassword & ";") 'Connection string to insert certificates in DB
         connTemp = New OdbcConnection(modCertMgmtPE.clsCertInfo.strConnection & ";Uid=" & modCertMgmtPE.clsCertInfo.strUserID & ";Pwd=" & modCertMgmtPE.clsCertInfo.strPassword & ";")
         bAnotherScan = False
@@ -673,22 +664,17 @@ Public Class clsCertProcessEngine
                                     If tblMostRecentTemps.Rows.Count > 0 Then
                                         bAnotherScan = True
                                         For Each rowTempToProcess As DataRow In tblMostRecentTemps.Rows
-                                            sNotificationHash = rowTempToProcess.Item("fenteno_temp_Issuer") + rowTempToProcess.Item("fenteno_temp_Subject") + rowTempToProcess.Item("fenteno_temp_SerialNumber") + rowTempToProcess.Item("fenteno_temp_NotBeforeDate") + rowTempToProcess.Item("fenteno_temp_NotAfterDate")
+                                            sHashSource = rowTempToProcess.Item("fenteno_temp_Issuer") + rowTempToProcess.Item("fenteno_temp_Subject") + rowTempToProcess.Item("fenteno_temp_SerialNumber") + rowTempToProcess.Item("fenteno_temp_NotBeforeDate") + rowTempToProcess.Item("fenteno_temp_NotAfterDate")
 
-                                            sCertHash = modCertMgmtPE.clsCertInfo.fcnGenerateHash(sNotificationHash)
+                                            sCertHash = modCertMgmtPE.clsCertInfo.fcnGenerateHash(sHashSource)
 
-                                            Select Case modCertMgmtPE.clsCertInfo.strDBType.ToUpper
-                                                Case "MYSQL"
-                                                    sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
-                                                Case Else
-                                                    sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
-                                            End Select
+                                            sPath = rowTempToProcess.Item("fenteno_temp_Path").ToString
                                             ' The DataTable filters below take backslashes as they
                                             ' are; only single quotes are doubled.
-                                            sPathParam = sPath.ToString.Replace("'", "''")
+                                            sPathFilter = sPath.Replace("'", "''")
 
                                             logger.Debug("Checking if certificate exists in Add table")
-                                            iRowCount = tblCertsFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathParam & "' and fenteno_certs_Hash='" & sCertHash & "'").Count
+                                            iRowCount = tblCertsFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathFilter & "' and fenteno_certs_Hash='" & sCertHash & "'").Count
                                             If iRowCount = 0 Then
                                                 logger.Debug("Cert Path=" & rowTempToProcess.Item("fenteno_temp_Path").ToString)
                                                 Dim rowCertsToUpdate As DataRow()
@@ -696,7 +682,7 @@ Public Class clsCertProcessEngine
                                                 ' their state to Modified. No ImportRow or GUID
                                                 ' check is needed, since the rows already belong to
                                                 ' the table being updated.
-                                                rowCertsToUpdate = tblCertsToUpdateFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathParam & "' and fenteno_certs_Hash='" & sCertHash & "'")
+                                                rowCertsToUpdate = tblCertsToUpdateFromTemp.Select("fenteno_certs_HostID='" & rowTempToProcess.Item("fenteno_temp_HostID") & "' and fenteno_certs_Path='" & sPathFilter & "' and fenteno_certs_Hash='" & sCertHash & "'")
 
                                                 logger.Debug("Certificates Returned:" & rowCertsToUpdate.Count)
                                                 If rowCertsToUpdate.Count > 0 Then
@@ -865,13 +851,10 @@ Public Class clsCertProcessEngine
         Dim cb As OdbcCommandBuilder
         Dim daCertTemp As OdbcDataAdapter
         Dim dtDeleteCerts As DataTable
-        Dim row As DataRow
-        Dim sqlCertTemp As String
         Dim connDeleteCerts As OdbcConnection = Nothing
 
         dtDeleteCerts = New DataTable
         daCertTemp = New OdbcDataAdapter
-        sqlCertTemp = ""
 
         Try
             connDeleteCerts = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
@@ -901,7 +884,6 @@ Public Class clsCertProcessEngine
 
                     dtDeleteCerts.Dispose()
                     dtDeleteCerts = Nothing
-                    row = Nothing
                     daCertTemp.Dispose()
                     daCertTemp = Nothing
                     cb.Dispose()
@@ -928,14 +910,11 @@ Public Class clsCertProcessEngine
         Dim cb As OdbcCommandBuilder
         Dim daTemp As OdbcDataAdapter
         Dim tblTemp As DataTable
-        Dim row As DataRow
 
         Dim connDB As OdbcConnection = Nothing
-        Dim strSQL As String
         tblTemp = New DataTable
         daTemp = New OdbcDataAdapter
 
-        strSQL = ""
 
         Try
             connDB = modCertMgmtPE.clsCertInfo.fcnOpenDBConnection(logger)
@@ -961,7 +940,6 @@ Public Class clsCertProcessEngine
 
                     tblTemp.Dispose()
                     tblTemp = Nothing
-                    row = Nothing
                     daTemp.Dispose()
                     daTemp = Nothing
                     cb.Dispose()
