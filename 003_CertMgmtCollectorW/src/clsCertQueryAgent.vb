@@ -1,5 +1,4 @@
 Option Explicit On
-Imports CertificateMgmt
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.IO
@@ -76,14 +75,14 @@ Public Class clsCertQueryAgent
     End Function
 
     Public Sub myTimer_Handler(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
-        Dim dataSourceName As String
+        Dim strAgentID As String
         Dim datasetAgentScanList As DataTable
         Dim datarowAgentScanList As DataRow
         Dim bRunNow As Boolean
         Dim dateNextRun As DateTime
         Dim odbcAdapter As Data.Odbc.OdbcDataAdapter
         Dim odbcBuilder As Data.Odbc.OdbcCommandBuilder
-        Dim datasetWin8 As DataTable
+        Dim datasetScanJob As DataTable
         Dim strErrors As String = Nothing
         Dim iNextRunTimeDiff As Integer
         Dim iFrequencyTotalMinutes As Integer
@@ -114,10 +113,10 @@ Public Class clsCertQueryAgent
                 'verify collector exists
                 logger.Debug("Checking for Collector record in Collector table")
                 ' "Failed" or "Created" means no scans are run on this tick.
-                dataSourceName = clsCertInfo.fcnCheckForAgentRecord(connDBMisc, clsCertInfo.strAgentName, strMachineName, logger)
+                strAgentID = clsCertInfo.fcnCheckForAgentRecord(connDBMisc, clsCertInfo.strAgentName, strMachineName, logger)
                 logger.Debug("Full collector name=" & strMachineName & "_" & clsCertInfo.strAgentName)
                 'Check to see that all of our connections are good.
-                If dataSourceName <> "Failed" And dataSourceName <> "Created" Then
+                If strAgentID <> "Failed" And strAgentID <> "Created" Then
                     'Connections are good, set the agent id
                     clsCertInfo.iAgentOwnerID = 0
                     ' Quotes are doubled for the SQL literal. The collector key is the machine
@@ -136,7 +135,7 @@ Public Class clsCertQueryAgent
                                     'If the differential is anything positive, do it.
                                     'If run now = 1, perform scan now.
 
-                                    If DateDiff(DateInterval.Minute, CDate(e.SignalTime), dateNextRun) <= 0 Or bRunNow Then
+                                    If DateDiff(DateInterval.Minute, e.SignalTime, dateNextRun) <= 0 Or bRunNow Then
                                         'Alert other services to wait
                                         iLogRecordGUID = clsCertInfo.fcnCreateLogRecord(connDBMisc, datarowAgentScanList("agview_scanname").ToString.Trim, Now, "Running...", logger)
                                         logger.Info("Processing scan job [" & datarowAgentScanList("agview_scanname").ToString.Trim & "] Started")
@@ -180,8 +179,8 @@ Public Class clsCertQueryAgent
                                         ' That is why the key column smnswr_scan_GUID must
                                         ' stay in the select list.
                                         odbcBuilder = New Data.Odbc.OdbcCommandBuilder(odbcAdapter)
-                                        datasetWin8 = New DataTable
-                                        odbcAdapter.Fill(datasetWin8)
+                                        datasetScanJob = New DataTable
+                                        odbcAdapter.Fill(datasetScanJob)
                                         ' A RunNow run only clears the flag and leaves NextRun
                                         ' unchanged. A scheduled run only advances NextRun,
                                         ' and RunNow stays as it was.
@@ -213,21 +212,21 @@ Public Class clsCertQueryAgent
                                             End If
                                             ' Rows(0) expects exactly one scanlist row for this
                                             ' GUID.
-                                            datasetWin8.Rows(0).Item("smnswr_scan_NextRun") = DateAdd(DateInterval.Minute, iIncrement * iFrequencyTotalMinutes, CDate(datarowAgentScanList("agview_NextRun")))
+                                            datasetScanJob.Rows(0).Item("smnswr_scan_NextRun") = DateAdd(DateInterval.Minute, iIncrement * iFrequencyTotalMinutes, CDate(datarowAgentScanList("agview_NextRun")))
                                         Else
-                                            datasetWin8.Rows(0).Item("smnswr_scan_RunNow") = False
+                                            datasetScanJob.Rows(0).Item("smnswr_scan_RunNow") = False
                                         End If
 
                                         Try
                                             ' A failed update is recorded against this job only,
                                             ' and the loop goes on to the next row.
-                                            odbcAdapter.Update(datasetWin8)
+                                            odbcAdapter.Update(datasetScanJob)
                                         Catch ex As Exception
                                             logger.Error("Error updating data", ex)
                                             strErrors = strErrors & ex.ToString
                                         End Try
-                                        datasetWin8.Dispose()
-                                        datasetWin8 = Nothing
+                                        datasetScanJob.Dispose()
+                                        datasetScanJob = Nothing
                                         odbcAdapter.Dispose()
                                         odbcAdapter = Nothing
                                         odbcBuilder.Dispose()
@@ -254,7 +253,7 @@ Public Class clsCertQueryAgent
                         datasetAgentScanList.Dispose()
                         datasetAgentScanList = Nothing
                     Else
-                        logger.Error("There was a problem connecting to the database for collector: " & dataSourceName)
+                        logger.Error("There was a problem connecting to the database for collector: " & strAgentID)
                     End If
                 End If
             Else
@@ -314,7 +313,7 @@ Public Class clsCertQueryAgent
             lstIPAddresses = fcnGetIPAddressRange(strHostName)
             Dim i As Integer
             For i = 0 To lstIPAddresses.Count - 1
-                logger.Debug("Processing a single address:" + lstIPAddresses(i).ToString)
+                logger.Debug("Processing a single address:" + lstIPAddresses(i))
                 structHostInfo = clsCertInfo.fcnGetHostNameFromIP(lstIPAddresses(i).ToString, logger)
                 logger.Debug("Checking to see if Host name is nothing")
                 If structHostInfo.structAlias.Length > 0 Then
@@ -337,7 +336,6 @@ Public Class clsCertQueryAgent
         Dim ipaddressItem As String()
         Dim strIPAddress As String
         Dim addressStartIP As IPAddress = Nothing
-        Dim addressEndIP As IPAddress = Nothing
         Dim lstReturnIPAddresses As New Collections.Generic.List(Of String)
         Dim strBase As String = ""
         Dim strValueStart As String
@@ -546,7 +544,7 @@ Public Class clsCertQueryAgent
             certStore.Close()
             Return True
         Catch ex As Exception
-            logger.Debug("Error opening certStore on host: " & structSingleHost.structAlias & ", Error: " & ex.Message.ToString)
+            logger.Debug("Error opening certStore on host: " & structSingleHost.structAlias & ", Error: " & ex.Message)
             certStore.Close()
             Return False
         End Try
@@ -591,7 +589,6 @@ Public Class clsCertQueryAgent
     Public Sub subReadURLCert(ByVal structHost As clsSecurity.structHostInfo, ByVal strPort As String)
         'Uses WebRequest to read the certificate from the srerver
         Dim iSlashPos As Integer
-        Dim strDescription As String = ""
         Dim strServerName As String = Nothing
         Dim ipHostAddress As IPAddress = Nothing
         Dim strURI As String
@@ -599,7 +596,7 @@ Public Class clsCertQueryAgent
         Dim responseWeb As WebResponse
         Dim cert As X509Certificate2
         Dim iOwnerID As Integer
-        Dim strCommonName As String
+        Dim strHostID As String
 
         If IPAddress.TryParse(structHost.structAlias, ipHostAddress) Then
             ipHostAddress = IPAddress.Parse(structHost.structAlias)
@@ -658,16 +655,16 @@ Public Class clsCertQueryAgent
                 cert = New X509Certificate2(requestWeb.ServicePoint.Certificate.Export(X509ContentType.Cert))
 
                 clsCertInfo.subUpdateHostInformation(connDBMisc, structHost, logger)
-                strCommonName = clsCertInfo.fcnGetHostID(connDBMisc, strServerName, logger)
-                If strCommonName = "Failed" Then
+                strHostID = clsCertInfo.fcnGetHostID(connDBMisc, strServerName, logger)
+                If strHostID = "Failed" Then
                     'bad things happened
                     responseWeb.Close()
                     Exit Try
                 End If
-                iOwnerID = clsCertInfo.fcnGetOwnerID(connDBMisc, strCommonName, logger)
+                iOwnerID = clsCertInfo.fcnGetOwnerID(connDBMisc, strHostID, logger)
                 ' The host ID must be numeric here. CInt throws otherwise, and the catch skips
                 ' this certificate.
-                clsCertInfo.subAddCertificateToTemp(connDBCW, cert, CStr(CInt(strCommonName)), iOwnerID, strURI, logger)
+                clsCertInfo.subAddCertificateToTemp(connDBCW, cert, CStr(CInt(strHostID)), iOwnerID, strURI, logger)
                 lngCertificatesProcessed = lngCertificatesProcessed + 1
             ElseIf Not responseWeb.ResponseUri.OriginalString = strServerName And Not responseWeb.ResponseUri.PathAndQuery = "/" Then
                 'Check for http redirect
