@@ -33,7 +33,7 @@ Partial Public Class frmJCServiceManager
             Installer.Commit(savedState)
             lblStatus.Text = "Service Installed!"
         Catch ex As Exception
-            MsgBox(ex.Message, 0, "Error during service install")
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error during service install")
         End Try
     End Sub
 
@@ -48,7 +48,7 @@ Partial Public Class frmJCServiceManager
             Installer.Uninstall(savedState)
             lblStatus.Text = "Service Uninstalled!"
         Catch ex As Exception
-            MsgBox(ex.Message, 0, "Error during service uninstall")
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error during service uninstall")
         End Try
     End Sub
 
@@ -61,7 +61,7 @@ Partial Public Class frmJCServiceManager
                 txtServiceLocation.Text = FolderBrowserDialog1.SelectedPath
                 Call subCheckIfServiceIsInstalled()
             Else
-                MsgBox("The selected directory is not a Java Collector Service directory", 0, "Choose Certificate Management Java Collector Service Directory")
+                MsgBox("The selected directory is not a Java Collector Service directory", MsgBoxStyle.OkOnly, "Choose Certificate Management Java Collector Service Directory")
             End If
         End If
     End Sub
@@ -82,7 +82,7 @@ Partial Public Class frmJCServiceManager
             Dim Services() As ServiceController
             Services = ServiceController.GetServices()
 
-            Dim Service As New ServiceController()
+            Dim Service As ServiceController
             Dim sPath As String
 
             For Each Service In Services
@@ -161,7 +161,7 @@ Partial Public Class frmJCServiceManager
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 0, "Determine Java Collector Service install status")
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Determine Java Collector Service install status")
         End Try
 
     End Sub
@@ -195,7 +195,7 @@ Partial Public Class frmJCServiceManager
 
         ' Switches rely on the button states set by the check above. If JCServiceWrapper.exe is
         ' not next to this program, that check never runs and the buttons keep their designer
-        ' defaults, so /INSTALL does nothing.
+        ' defaults, so /INSTALL installs nothing.
         If My.Application.CommandLineArgs.Count > 0 Then
             Dim sArg As String
             For Each sArg In My.Application.CommandLineArgs
@@ -240,7 +240,7 @@ Partial Public Class frmJCServiceManager
             Dim Services() As ServiceController
             Services = ServiceController.GetServices()
 
-            Dim Service As New ServiceController()
+            Dim Service As ServiceController
 
             For Each Service In Services
                 If Service.ServiceName = "Certificate Management Java Collector" Then
@@ -270,7 +270,7 @@ Partial Public Class frmJCServiceManager
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
-            MsgBox(ex.Message, 0, "Error Starting/Stopping the service")
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error Starting/Stopping the service")
             Call subCheckIfServiceIsInstalled()
         End Try
     End Sub
