@@ -149,7 +149,7 @@ Public Class frmWCServiceManager
     End Sub
 
     Sub subCheckIfServiceIsInstalled()
-        Dim strServiceName As String
+        Dim strServicePath As String
         Dim ctlServicesList() As ServiceProcess.ServiceController
         Dim ctlService As ServiceProcess.ServiceController
         Dim iCounter As Integer
@@ -167,30 +167,27 @@ Public Class frmWCServiceManager
             txtAgentName.Enabled = True
 
             ctlServicesList = ServiceProcess.ServiceController.GetServices()
-            ctlService = New ServiceProcess.ServiceController
 
-            Dim item As ServiceProcess.ServiceController
-            For Each item In ctlServicesList
-                ctlService = item
+            For Each ctlService In ctlServicesList
                 ' For example, the name " North " trims to give the service "Certificate
                 ' Management (North)". The same string is built for the registry key and in
                 ' subStartStopService.
                 If ctlService.ServiceName = "Certificate Management (" & txtAgentName.Text.Trim & ")" Then
                     ctlService.Refresh()
 
-                    strServiceName = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Certificate Management (" & txtAgentName.Text.Trim & ")", "ImagePath", ""))
+                    strServicePath = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Certificate Management (" & txtAgentName.Text.Trim & ")", "ImagePath", ""))
                     ' This assumes ImagePath is wrapped in quotes and drops its first and last
                     ' characters. An empty value makes Mid throw, and the Catch below reports it.
-                    strServiceName = Mid(strServiceName, 2, strServiceName.Length - 2)
+                    strServicePath = Mid(strServicePath, 2, strServicePath.Length - 2)
                     ' InStrRev is 1-based. For C:\Svc\CertMgmtCollectorW.exe the last "\" is at 7,
                     ' and Substring(0, 6) gives C:\Svc.
-                    strServiceName = strServiceName.Substring(0, InStrRev(strServiceName, "\") - 1)
+                    strServicePath = strServicePath.Substring(0, InStrRev(strServicePath, "\") - 1)
 
                     ' The match ignores case only, so a trailing backslash on either side stops it
                     ' from matching.
-                    If strServiceName.ToLower = txtServiceLocation.Text.ToLower Then
+                    If strServicePath.ToLower = txtServiceLocation.Text.ToLower Then
                         lblServiceInstallStatus.Text = "Collector installed"
-                        lblPathToService.Text = strServiceName
+                        lblPathToService.Text = strServicePath
 
                         ' The name is locked so it stays tied to the service installed from this
                         ' folder.
@@ -198,7 +195,7 @@ Public Class frmWCServiceManager
                         btnInstallService.Enabled = False
                     Else
                         lblServiceInstallStatus.Text = "Collector installed from another location"
-                        lblPathToService.Text = strServiceName
+                        lblPathToService.Text = strServicePath
 
                         btnInstallService.Enabled = False
                     End If
@@ -340,11 +337,8 @@ Public Class frmWCServiceManager
 
         Try
             ctlServicesList = ServiceProcess.ServiceController.GetServices()
-            ctlService = New ServiceProcess.ServiceController
 
-            Dim item As ServiceProcess.ServiceController
-            For Each item In ctlServicesList
-                ctlService = item
+            For Each ctlService In ctlServicesList
                 If ctlService.ServiceName = "Certificate Management (" & txtAgentName.Text.Trim & ")" Then
                     ctlService.Refresh()
                     ' The action follows the button text, not the live status. The check sets the
