@@ -42,7 +42,7 @@ Partial Class frmProperties
         Me.txtODBCRetypePassword = New System.Windows.Forms.TextBox()
         Me.Label17 = New System.Windows.Forms.Label()
         Me.txtODBCPortOrSchema = New System.Windows.Forms.TextBox()
-        Me.lblMSSQLDBName = New System.Windows.Forms.Label()
+        Me.lblODBCInstanceOrPort = New System.Windows.Forms.Label()
         Me.cmbDBType = New System.Windows.Forms.ComboBox()
         Me.Label15 = New System.Windows.Forms.Label()
         Me.txtODBCDatabaseName = New System.Windows.Forms.TextBox()
@@ -252,7 +252,7 @@ Partial Class frmProperties
         Me.TabPage1.Controls.Add(Me.txtODBCRetypePassword)
         Me.TabPage1.Controls.Add(Me.Label17)
         Me.TabPage1.Controls.Add(Me.txtODBCPortOrSchema)
-        Me.TabPage1.Controls.Add(Me.lblMSSQLDBName)
+        Me.TabPage1.Controls.Add(Me.lblODBCInstanceOrPort)
         Me.TabPage1.Controls.Add(Me.cmbDBType)
         Me.TabPage1.Controls.Add(Me.Label15)
         Me.TabPage1.Controls.Add(Me.txtODBCDatabaseName)
@@ -329,14 +329,14 @@ Partial Class frmProperties
         Me.txtODBCPortOrSchema.Size = New System.Drawing.Size(359, 23)
         Me.txtODBCPortOrSchema.TabIndex = 3
         '
-        'lblMSSQLDBName
+        'lblODBCInstanceOrPort
         '
-        Me.lblMSSQLDBName.Location = New System.Drawing.Point(6, 108)
-        Me.lblMSSQLDBName.Name = "lblMSSQLDBName"
-        Me.lblMSSQLDBName.Size = New System.Drawing.Size(172, 19)
-        Me.lblMSSQLDBName.TabIndex = 36
-        Me.lblMSSQLDBName.Text = "Port:"
-        Me.lblMSSQLDBName.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lblODBCInstanceOrPort.Location = New System.Drawing.Point(6, 108)
+        Me.lblODBCInstanceOrPort.Name = "lblODBCInstanceOrPort"
+        Me.lblODBCInstanceOrPort.Size = New System.Drawing.Size(172, 19)
+        Me.lblODBCInstanceOrPort.TabIndex = 36
+        Me.lblODBCInstanceOrPort.Text = "Port:"
+        Me.lblODBCInstanceOrPort.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmbDBType
         '
@@ -808,7 +808,7 @@ Partial Class frmProperties
     Friend WithEvents cmbDBType As System.Windows.Forms.ComboBox
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents txtODBCPortOrSchema As System.Windows.Forms.TextBox
-    Friend WithEvents lblMSSQLDBName As System.Windows.Forms.Label
+    Friend WithEvents lblODBCInstanceOrPort As System.Windows.Forms.Label
     Friend WithEvents cmbJDBCDBType As System.Windows.Forms.ComboBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents txtODBCRetypePassword As System.Windows.Forms.TextBox

@@ -31,7 +31,7 @@ Public Class frmProperties
         Dim xmldoc As New Xml.XmlDocument
         Dim xmlnode As Xml.XmlNodeList
         Dim node, childnode As Xml.XmlNode
-        Dim arrPort(), arrSplit() As String
+        Dim arrKeyValue(), arrSplit() As String
         Dim strSplit As String
 
         Dim arrSplit2(), arrSplit3(), arrOracle() As String
@@ -59,42 +59,42 @@ Public Class frmProperties
                             ' empty key and matches no case.
                             arrSplit = childnode.InnerText.Trim.Split(";")
                             For Each strSplit In arrSplit
-                                arrPort = strSplit.Split("=")
-                                Select Case arrPort(0).ToUpper
+                                arrKeyValue = strSplit.Split("=")
+                                Select Case arrKeyValue(0).ToUpper
                                     Case "DRIVER"
                                         ' The driver is stored wrapped in braces, so the first and
                                         ' last characters are dropped: "{X}" becomes "X". If this
                                         ' changes the selection,
                                         ' cmbODBCDrivers_SelectedIndexChanged runs and resets the
                                         ' type, the default port and the connection text.
-                                        cmbODBCDrivers.Text = arrPort(1).ToString.Substring(1, arrPort(1).Length - 2)
+                                        cmbODBCDrivers.Text = arrKeyValue(1).Substring(1, arrKeyValue(1).Length - 2)
                                     Case "SERVER"
                                         ' SQL Server stores "host\instance". Example:
                                         ' "db1\SQLEXPRESS" puts db1 in the server box and
                                         ' SQLEXPRESS in the port/instance box.
-                                        arrSplit2 = arrPort(1).Split("\")
-                                        txtODBCDatabaseServer.Text = arrSplit2(0).ToString
+                                        arrSplit2 = arrKeyValue(1).Split("\")
+                                        txtODBCDatabaseServer.Text = arrSplit2(0)
                                         If arrSplit2.Count > 1 Then
-                                            txtODBCPortOrSchema.Text = arrSplit2(1).ToString
+                                            txtODBCPortOrSchema.Text = arrSplit2(1)
                                         End If
                                     Case "DATABASE"
-                                        txtODBCDatabaseName.Text = arrPort(1).ToString
+                                        txtODBCDatabaseName.Text = arrKeyValue(1)
                                     ' Oracle stores "host:port/database" under dbq. Example:
                                     ' "db1:1521/orcl" gives server db1, port 1521 and database
                                     ' orcl.
                                     Case "DBQ"
-                                        arrOracle = arrPort(1).Split("/")
+                                        arrOracle = arrKeyValue(1).Split("/")
                                         If arrOracle.Length > 1 Then
-                                            txtODBCDatabaseName.Text = arrOracle(1).ToString
+                                            txtODBCDatabaseName.Text = arrOracle(1)
                                         End If
 
                                         arrSplit3 = arrOracle(0).Split(":")
-                                        txtODBCDatabaseServer.Text = arrSplit3(0).ToString
+                                        txtODBCDatabaseServer.Text = arrSplit3(0)
                                         If arrSplit3.Length > 1 Then
-                                            txtODBCPortOrSchema.Text = arrSplit3(1).ToString
+                                            txtODBCPortOrSchema.Text = arrSplit3(1)
                                         End If
                                     Case "PORT"
-                                        txtODBCPortOrSchema.Text = arrPort(1).ToString
+                                        txtODBCPortOrSchema.Text = arrKeyValue(1)
                                 End Select
 
                             Next
@@ -177,14 +177,14 @@ Public Class frmProperties
                                         txtJDBCDatabase.Text = arrSplit_MySQL(3).Trim
                                     End If
                                     If arrSplit_MySQL2.Count > 1 Then
-                                        txtJDBCPort.Text = arrSplit_MySQL2(1).ToString
+                                        txtJDBCPort.Text = arrSplit_MySQL2(1)
                                     End If
 
                                 Case "SQLSERVER"
                                     arrSplit_MSSQL = childnode.InnerText.Trim.Split("/")
                                     arrSplit_MSSQL2 = arrSplit_MSSQL(2).Split(";")
                                     'sqlserver://%s;instanceName=%i;databaseName=%d
-                                    txtJDBCServer.Text = arrSplit_MSSQL2(0).ToString
+                                    txtJDBCServer.Text = arrSplit_MSSQL2(0)
                                     ' Parts are taken by position. Three parts means the instance
                                     ' is present and comes before databaseName, as
                                     ' subCreateJDBCConnectionString writes it. With two parts, the
@@ -206,7 +206,7 @@ Public Class frmProperties
                                     txtJDBCServer.Text = arrSplit_Oracle2.First
                                     txtJDBCDatabase.Text = arrSplit_Oracle.Last
                                     If arrSplit_Oracle2.Count > 1 Then
-                                        txtJDBCPort.Text = arrSplit_Oracle2(1).ToString
+                                        txtJDBCPort.Text = arrSplit_Oracle2(1)
                                     End If
 
                             End Select
@@ -804,7 +804,7 @@ Public Class frmProperties
                 txtODBCConnection.Enabled = True
                 txtODBCPortOrSchema.Enabled = True
                 btnODBCSavePropertiesfile.Enabled = True
-                lblMSSQLDBName.Text = "Oracle Port:"
+                lblODBCInstanceOrPort.Text = "Oracle Port:"
                 lblODBCDBName.Text = "Oracle Database:"
             Case cmbDBType.Text = "Microsoft SQL Server"
                 txtODBCDatabaseName.Enabled = True
@@ -814,7 +814,7 @@ Public Class frmProperties
                 txtODBCConnection.Enabled = True
                 txtODBCPortOrSchema.Enabled = True
                 btnODBCSavePropertiesfile.Enabled = True
-                lblMSSQLDBName.Text = "(Optional) Instance:"
+                lblODBCInstanceOrPort.Text = "(Optional) Instance:"
                 lblODBCDBName.Text = "MSSQL Database:"
             Case cmbDBType.Text = "MySQL"
                 txtODBCDatabaseName.Enabled = True
@@ -824,7 +824,7 @@ Public Class frmProperties
                 txtODBCConnection.Enabled = True
                 txtODBCPortOrSchema.Enabled = True
                 btnODBCSavePropertiesfile.Enabled = True
-                lblMSSQLDBName.Text = "MySQL Port:"
+                lblODBCInstanceOrPort.Text = "MySQL Port:"
                 lblODBCDBName.Text = "MySQL Database:"
             Case Else
 
@@ -840,7 +840,7 @@ Public Class frmProperties
         subEnableDisableSaveTestButtons()
     End Sub
 
-    Private Sub txtODBCSchema_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtODBCPortOrSchema.TextChanged
+    Private Sub txtODBCPortOrSchema_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtODBCPortOrSchema.TextChanged
         subCreateODBCDatabaseConnection()
         subEnableDisableSaveTestButtons()
     End Sub
